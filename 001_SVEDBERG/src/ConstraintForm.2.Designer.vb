@@ -1,0 +1,52 @@
+Partial Class ConstraintForm
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _Line4_2 As System.Windows.Forms.Label
+    Public WithEvents _Label1_1 As System.Windows.Forms.Label
+    Public WithEvents _Label3_1 As System.Windows.Forms.Label
+    Public WithEvents _Line4_4 As System.Windows.Forms.Label
+    Public WithEvents _Label3_0 As System.Windows.Forms.Label
+    Public WithEvents _Line4_1 As System.Windows.Forms.Label
+    Public WithEvents _Line4_0 As System.Windows.Forms.Label
+    Public WithEvents _Label1_0 As System.Windows.Forms.Label
+    Public WithEvents _ALabel_0 As System.Windows.Forms.Label
+    Friend WithEvents ReSize1 As LarcomAndYoung.Windows.Forms.ReSize
+    Friend WithEvents cmdSwitchOligomers As System.Windows.Forms.Button
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Public WithEvents _MWRatioInput_5 As System.Windows.Forms.TextBox
+    Public WithEvents _RatioInput_5 As System.Windows.Forms.TextBox
+    Public WithEvents _MLinkToFrame_5 As System.Windows.Forms.GroupBox
+    Public WithEvents _LinkToFrame_5 As System.Windows.Forms.GroupBox
+    Public WithEvents _optLinkTo_33 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_34 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_35 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_6 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_7 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_8 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_9 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_10 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_12 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_13 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_14 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_15 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_16 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_18 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_19 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_20 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_21 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_22 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_28 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_27 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_26 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_25 As System.Windows.Forms.RadioButton
+    Public WithEvents _MoptLinkTo_24 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_27 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_26 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_25 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_24 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_28 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_22 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_18 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_19 As System.Windows.Forms.RadioButton
+    Public WithEvents _optLinkTo_20 As System.Windows.Forms.RadioButton
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmWBMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _txtVBarInput_5 As MyControls.FloatBox
+    Public WithEvents _lblVbar_5 As System.Windows.Forms.Label
+    Friend WithEvents grpGraphOptions As System.Windows.Forms.GroupBox
+    Friend WithEvents chkSingleScan As System.Windows.Forms.CheckBox
+    Friend WithEvents spnScanNumber As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkVaryColors As System.Windows.Forms.CheckBox
+    Friend WithEvents chkVaryPoints As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowLegend As System.Windows.Forms.CheckBox
+    Friend WithEvents chkEveryNth As System.Windows.Forms.CheckBox
+    Friend WithEvents spnGraphEveryN As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkRemoveTIN As System.Windows.Forms.CheckBox
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents Panel4 As System.Windows.Forms.Panel
+    Friend WithEvents Panel5 As System.Windows.Forms.Panel
+    Friend WithEvents tabMeniscusOptions As System.Windows.Forms.TabControl
+    Friend WithEvents tbpgPositions As System.Windows.Forms.TabPage
+    Friend WithEvents tbpgMenDisplay As System.Windows.Forms.TabPage
+    Public WithEvents txtMeniscus As MyControls.FloatBox
+    Friend WithEvents grpMeniscus As System.Windows.Forms.GroupBox
+    Public WithEvents chkZoomMeniscus As System.Windows.Forms.CheckBox
+    Friend WithEvents grpFitRegion As System.Windows.Forms.GroupBox
+    Public WithEvents txtBaseCutoff As MyControls.FloatBox
+    Public WithEvents _lblAny_3 As System.Windows.Forms.Label
+    Public WithEvents txtMeniscusClearance As MyControls.FloatBox
+    Friend WithEvents grpCellBase As System.Windows.Forms.GroupBox
+    Public WithEvents _lblAny_7 As System.Windows.Forms.Label
+    Friend WithEvents txtCellBase As MyControls.FloatBox
+    Friend WithEvents chkIDScans As System.Windows.Forms.CheckBox
+    Public WithEvents fraMenDisplay As System.Windows.Forms.GroupBox
+    Public WithEvents optMen3d As System.Windows.Forms.RadioButton
+    Public WithEvents opt2D As System.Windows.Forms.RadioButton
+    Friend WithEvents tbpgJitter As System.Windows.Forms.TabPage
+    Public WithEvents fraFringe As System.Windows.Forms.GroupBox
+    Public WithEvents fraJitter As System.Windows.Forms.GroupBox
+    Public WithEvents chkJitterAuto As System.Windows.Forms.CheckBox
+    Public WithEvents chkJitterManual As System.Windows.Forms.CheckBox
+    Public WithEvents chkFringeAuto As System.Windows.Forms.CheckBox
+    Public WithEvents chkFringeManual As System.Windows.Forms.CheckBox
+    Public WithEvents cmbFringeMethod As System.Windows.Forms.ComboBox
+    Public WithEvents grpMenData As System.Windows.Forms.GroupBox
+    Friend WithEvents spnMenN As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkMenShowEvery As System.Windows.Forms.CheckBox
+    Public WithEvents chkShifted As System.Windows.Forms.CheckBox
+    Friend WithEvents grpMaxBuildup As System.Windows.Forms.GroupBox
+    Public WithEvents lblSig As System.Windows.Forms.Label
+    Friend WithEvents txtMaxBuildup As MyControls.FloatBox
+    Public WithEvents pbCutoff As System.Windows.Forms.PictureBox
+    Friend WithEvents chkLimitBuildup As System.Windows.Forms.CheckBox
+    Public WithEvents Label3 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmWBMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _tabFitMon_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents tabFitMon As System.Windows.Forms.TabControl
+    Public WithEvents cmdCancelFit As System.Windows.Forms.Button
+    Public WithEvents cmdNextIter As System.Windows.Forms.Button
+    Public WithEvents cmdFit As System.Windows.Forms.Button
+    Public WithEvents cmdShowConstraint As System.Windows.Forms.Button
+    Public WithEvents cmdComputeConfidence As System.Windows.Forms.Button
+    Public WithEvents cmdViewCorr As System.Windows.Forms.Button
+    Public WithEvents cmdSendReportToClipboard As System.Windows.Forms.Button
+    Public WithEvents cmdPrintReport As System.Windows.Forms.Button
+    Public WithEvents fraPrintReport As System.Windows.Forms.GroupBox
+    Public WithEvents _lblResults1_3 As System.Windows.Forms.Label
+    Public WithEvents lblReducedChiSq As System.Windows.Forms.Label
+    Public WithEvents _lblResults1_2 As System.Windows.Forms.Label
+    Public WithEvents lblResults4 As System.Windows.Forms.Label
+    Public WithEvents lblRMS As System.Windows.Forms.Label
+    Public WithEvents _lblResults1_4 As System.Windows.Forms.Label
+    Public WithEvents lblDegFreedom As System.Windows.Forms.Label
+    Public WithEvents lblSSQ As System.Windows.Forms.Label
+    Public WithEvents _fraFitStatistics_1 As System.Windows.Forms.GroupBox
+    Public WithEvents lblCorrelationMessage As System.Windows.Forms.Label
+    Public WithEvents cmdCopyGraph As System.Windows.Forms.Button
+    Public WithEvents cmdPrintGraph As System.Windows.Forms.Button
+    Public WithEvents cmbGraphList As System.Windows.Forms.ComboBox
+    Public WithEvents _lblAny_19 As System.Windows.Forms.Label
+    Public WithEvents _lblAny_1 As System.Windows.Forms.Label
+    Public WithEvents cmdLoad As System.Windows.Forms.Button
+    Public WithEvents optInterference As System.Windows.Forms.RadioButton
+    Public WithEvents optAbsorbance As System.Windows.Forms.RadioButton
+    Public WithEvents fraDataType As System.Windows.Forms.GroupBox
+    Public WithEvents fraCell As System.Windows.Forms.GroupBox
+    Public WithEvents txtSpikeThreshold As MyControls.FloatBox
+    Public WithEvents chkDespike As System.Windows.Forms.CheckBox
+    Public WithEvents chkLoadEveryN As System.Windows.Forms.CheckBox
+    Public WithEvents _lblAny_0 As System.Windows.Forms.Label
+    Public WithEvents fraLoadOptions As System.Windows.Forms.GroupBox
+    Public WithEvents cmdAddMoreScans As System.Windows.Forms.Button
+    Public WithEvents cmdReplaceScans As System.Windows.Forms.Button
+    Public WithEvents cmdRemoveScans As System.Windows.Forms.Button
+    Public WithEvents lstFileList As System.Windows.Forms.CheckedListBox
+    Public WithEvents _pbMeniscusMarker_0 As System.Windows.Forms.PictureBox
+    Friend WithEvents graScans3D As Gigasoft.ProEssentials.Pe3do
+    Friend WithEvents graVarious As MyControls.MyPesgo
+    Friend WithEvents graFitOverlay As MyControls.MyPesgo
+    Friend WithEvents docPrintDoc As System.Drawing.Printing.PrintDocument
+    Friend WithEvents spnCell As System.Windows.Forms.NumericUpDown
+    Friend WithEvents spnSpecies As System.Windows.Forms.NumericUpDown
+    Friend WithEvents spnLoadEveryN As System.Windows.Forms.NumericUpDown
+End Class
