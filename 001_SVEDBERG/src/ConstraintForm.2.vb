@@ -3,6 +3,7 @@ Option Explicit On
 
 Partial Friend Class ConstraintForm
     Inherits System.Windows.Forms.Form
+    Private aq As Boolean
 
     Public Shared Property DefInstance() As ConstraintForm
         Get

@@ -29,6 +29,12 @@ Module GNLLSQ_Pre_Post
     Public gintReportIndent As Integer = 30 ' # of Columns (approxmately) to indent for reports in results window
     Public HighCorrelation As Single = 0.97
     Public VeryHighCorrelation As Single = 0.99
+    ''' <summary>
+    ''' Values of NLLSQClass.IsWeighted: 0 for an unweighted fit.
+    ''' </summary>
+    Public Enum WeightingEnum As Short
+        none = 0
+    End Enum
 
     ''' <summary>
     ''' Clamps each fitted parameter to its bounds. Bounds are in external units, so each value is

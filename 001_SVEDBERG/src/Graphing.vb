@@ -11,6 +11,10 @@ Module Graphing
     ''' </summary>
     Public Const cMissingValue As Single = -3.4E+38F
     ''' <summary>
+    ''' The graph type of NLLSQClass.GraphY that draws the X-Y data with the fit curve.
+    ''' </summary>
+    Public Const FITGRAPH As Short = 1
+    ''' <summary>
     ''' The tick spacing, scientific flag, decimals and label format of each axis, saved on the
     ''' first zoom and written back by RestoreAfterZoom.
     ''' </summary>

@@ -4,6 +4,21 @@ Imports System.IO
 Imports NumericalMethods
 Imports SVEDBERG.GF
 Partial Public Class NLLSQClass
+    ''' <summary>
+    ''' ParmsFitted holds a fitted slot number (0 and up) or one of these markers.
+    ''' </summary>
+    Public Enum ParmStatusEnum As Short
+        NotFitted = -1
+        NotFittable = -2
+        GeneralConstraint = -3
+    End Enum
+    ''' <summary>
+    ''' The bits of DoConstraints: s constraints and M constraints.
+    ''' </summary>
+    Public Enum ConstraintEnum As Short
+        SConstraint = 1
+        MConstraint = 2
+    End Enum
     Dim SumOfWeights As Single
     Public GraphOptions As GraphOptionsStructure
     Public XLogFlag As Boolean
@@ -235,6 +250,16 @@ ErrHand:
         Alpha = 1.0#
         ' One flag per parameter; with NParms 0 the array is empty.
         ReDim BoundFlags(0 To NParms - 1)
+    End Sub
+
+    ''' <summary>
+    ''' A change of parameters, model or options makes the computed function, the fit and its
+    ''' confidence intervals stale.
+    ''' </summary>
+    Public Sub InvalidateFitResults()
+        FunctionComputed = False
+        FitCompleted = False
+        ConfidenceIntervalsComputed = False
     End Sub
 
     Private Sub CalcSumOfWeights()

@@ -14,6 +14,9 @@ Public Class ScanClass
 		matcMeniscus = 1
 		matcAirAir = 2
 	End Enum
+	Public Enum MatchMembers
+		matmNone = 0
+	End Enum
 
     Public MeniscusSet, ScansIncluded() As Boolean, LoadEveryN, ScansLoaded, DoDespike, DidDespike, Interference, Fluorescence, PseudoAbsorbance As Boolean
     Public IsClaverie As Boolean 'True if scan came from Claverie program

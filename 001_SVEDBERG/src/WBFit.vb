@@ -778,6 +778,18 @@ FcnError:
         If ExtendedTINExists Then ExtendedTIN = Nothing
         ExtendedTINExists = False
     End Sub
+    ''' <summary>
+    ''' A change of the data (scans, meniscus, range, points) makes every result of the fit stale.
+    ''' </summary>
+    Sub InvalidateFitData()
+        InvalidateFitResults()
+    End Sub
+    ''' <summary>
+    ''' Stops a running fit or calculation: the loops test WasAborted and leave.
+    ''' </summary>
+    Sub AbortOperation()
+        WasAborted = True
+    End Sub
     Sub CalcExtendedTIN() ' calculates extended TIN arrays from the lowest scan start to the data end
         Const LowEnd As Single = 10.0!
         Const HighEnd As Single = 0.0!

@@ -437,7 +437,7 @@ Partial Module Whole_boundary
                 End If
             Else
                 .Data.DeltaC = False
-                .Data.Scans.DoMatch = WB_Data_class.MatchYDistEnum.NoYMatch
+                .Data.Scans.DoMatch = ScanClass.MatchMembers.matmNone
             End If
             ReDim .Data.Scans.FringeShift(0 To .Data.Scans.MaxScans - 1)
             If vnum > 6 Then

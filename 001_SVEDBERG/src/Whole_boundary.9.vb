@@ -515,7 +515,7 @@ ErrorHandler:
             ' 1, 0) the same as ParmBounds(1, 0).
             gfitCurrentFit.ParmBounds(2, 0) = gfitCurrentFit.ParmBounds(1, 0) / (3 * DfromS(gfitCurrentFit.ParmBounds(3 * Index + 1, 0)))
             Select Case gfitCurrentFit.kDaUnits
-                Case WBFit.MWUnitsEnum.KiloDaltons, WBFit.MWUnitsEnum.myMultiples
+                Case WBFit.MWUnitsEnum.Buoyant, WBFit.MWUnitsEnum.TrueM
                     FitSeq.ParmBounds(2, 0) = gfitCurrentFit.IntToExt(gfitCurrentFit.ParmBounds(2, 0), 2)
                     FitSeq.ParmBounds(2, 1) = gfitCurrentFit.IntToExt(gfitCurrentFit.ParmBounds(2, 1), 2)
             End Select

@@ -73,6 +73,22 @@ Friend Class frmAnalMenu
 
 	End Sub
 
+    ''' <summary>
+    ''' True when a navigation tree font size (6 to 14 points) was kept as a preference.
+    ''' </summary>
+    Private ReadOnly Property SimpleNewFontSizeEnabled() As Boolean
+        Get
+            Return My.Settings.NavTreeFontSize >= 6 And My.Settings.NavTreeFontSize <= 14
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Gives the navigation tree the font size kept by Change Tree Font.
+    ''' </summary>
+    Private Sub SimpleNewFontSize()
+        Me.trvAnalTree.Font = New Drawing.Font(Me.trvAnalTree.Font.FontFamily, My.Settings.NavTreeFontSize, FontStyle.Regular)
+    End Sub
+
     Private Sub frmAnalMenu_Load(ByVal eventSender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'resets control properties to maintain proper appearance at design time
 

@@ -179,7 +179,7 @@ Partial Friend Class frmWBMain
                     rtbLog.AppendTextLine("Peak " & Format(intMajorPeak + 1) & " was designated as the major species and will be fitted as species 1. The masses of all other species will be linked to that of species 1 assuming a constant f/f0 ratio.")
                     Fit.NumMConstraints = intNumPeaks - 1
                     Fit.NumSConstraints = 0
-                    gfitCurrentFit.DoConstraints = enumConstraintFlag.cfMConstraints
+                    gfitCurrentFit.DoConstraints = NLLSQClass.ConstraintEnum.MConstraint
                     ' Species 2 to intNumPeaks each have their mass linked to species 1.
                     For i = 0 To intNumPeaks - 2
                         Fit.MConstraints(i).Linked = i + 2

@@ -21,7 +21,7 @@ Partial Friend Class frmWBMain
                            & "all files (*.*)|*.*"
         ' The cell letter is the last character of the last set's scan name. A name ending in "2"
         ' gives a default of "cell2_TIN.ra2".
-        Dim CellLetter As String = Right(myFit.Data.Scans.ScanList(myFit.Data.Scans.SetMap(myFit.NSets - 1)), 1)
+        Dim CellLetter As String = Strings.Right(myFit.Data.Scans.ScanList(myFit.Data.Scans.SetMap(myFit.NSets - 1)), 1)
         Dim TIN_Scan As String = "cell" & CellLetter & "_TIN."
         If myFit.Data.Scans.Interference Then
             TIN_Scan = TIN_Scan & "ip"

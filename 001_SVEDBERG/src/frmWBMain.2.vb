@@ -12,8 +12,8 @@ Partial Friend Class frmWBMain
     ''' </summary>
     Dim mctrlPanels(6) As System.Windows.Forms.Panel
     Dim crlf As String = vbCrLf
-    Dim Fit As New WBFit
-    Dim ClaverieParms As New Whole_boundary.ClaverieSet
+    Friend Fit As New WBFit
+    Friend ClaverieParms As New Whole_boundary.ClaverieSet
 
     Public Sub New()
         MyBase.New()

@@ -60,7 +60,7 @@ Partial Friend Class frmWBMain
                     ' Replacing the data shrinks the scan arrays back to 10 slots before the new
                     ' names are parsed.
                     With Fit.Data.Scans
-                        .ReDimSetArrays((10))
+                        .ReDimSetArrays((10), True)
                     End With
                     'make sure the New Data File button is disabled
                     Fit.DataFromDirectory = ""
@@ -449,7 +449,7 @@ Partial Friend Class frmWBMain
         If flag Then
             lstFileList.Items.Clear()
 
-            Fit.Data.Scans.ReDimSetArrays((10))
+            Fit.Data.Scans.ReDimSetArrays((10), True)
 
             ' Cleared before SetButtons so the button updates are handled as user-level changes.
             mblnSettingButtons = False

@@ -193,19 +193,19 @@ Partial Friend Class frmWBMain
                 ' ParmsFitted holds either a CTL_ marker or a fitted slot number. Any slot number
                 ' falls to Case Else and shows as fitted.
                 Select Case .ParmsFitted(ShownParmsMap(I))
-                    Case CTL_CONSTRAINED
+                    Case NLLSQClass.ParmStatusEnum.GeneralConstraint
                         Me.chkFitParm(I).CheckState = System.Windows.Forms.CheckState.Indeterminate
                         Me.chkFitParm(I).Text = "constrained"
                         Me.txtParmGuess(I).Enabled = False
                         Me.txtParmGuess(I).BackColor = System.Drawing.Color.LightGoldenrodYellow
                         Me.chkFitParm(I).Enabled = False
-                    Case CTL_NOT_USED
+                    Case NLLSQClass.ParmStatusEnum.NotFittable
                         Me.chkFitParm(I).CheckState = System.Windows.Forms.CheckState.Indeterminate
                         Me.chkFitParm(I).Text = "not in use"
                         Me.txtParmGuess(I).Enabled = False
                         Me.chkFitParm(I).Enabled = False
                         Me.txtParmGuess(I).BackColor = System.Drawing.SystemColors.Control
-                    Case CTL_NOT_FITTED
+                    Case NLLSQClass.ParmStatusEnum.NotFitted
                         Me.txtParmGuess(I).Enabled = True
                         Me.chkFitParm(I).Enabled = True
                         Me.chkFitParm(I).CheckState = System.Windows.Forms.CheckState.Unchecked
@@ -231,15 +231,15 @@ Partial Friend Class frmWBMain
                     If Len(.ParmUnits(ShownParmsMap(I))) And (Size.Width < Me.txtParmGuess(0).Left - Me.lblParameterName(0).Left) Then Me.lblParameterName(I).Text = Me.lblParameterName(I).Text & "  " & "(" & .ParmUnits(ShownParmsMap(I)) & ")"
                     Me.txtParmGuess(I).Tag = Format(ShownParmsMap(I))
                     Select Case Fit.ParmsFitted(ShownParmsMap(I))
-                        Case CTL_CONSTRAINED
+                        Case NLLSQClass.ParmStatusEnum.GeneralConstraint
                             Me.chkFitParm(I).CheckState = System.Windows.Forms.CheckState.Indeterminate
                             Me.chkFitParm(I).Text = "constrained"
                             Me.chkFitParm(I).Enabled = False
-                        Case CTL_NOT_USED
+                        Case NLLSQClass.ParmStatusEnum.NotFittable
                             Me.chkFitParm(I).CheckState = System.Windows.Forms.CheckState.Indeterminate
                             Me.chkFitParm(I).Text = "not in use"
                             Me.chkFitParm(I).Enabled = False
-                        Case CTL_NOT_FITTED
+                        Case NLLSQClass.ParmStatusEnum.NotFitted
                             Me.chkFitParm(I).Enabled = True
                             Me.chkFitParm(I).CheckState = System.Windows.Forms.CheckState.Unchecked
                             Me.chkFitParm(I).Text = "No"
@@ -538,7 +538,7 @@ Partial Friend Class frmWBMain
 
         I2 = 0
         For I = 0 To Fit.MaxParms - 1
-            If Fit.ParmsFitted(I) <> CTL_NOT_USED Then
+            If Fit.ParmsFitted(I) <> NLLSQClass.ParmStatusEnum.NotFittable Then
                 FitArray(I2) = I
                 I2 = I2 + 1
             End If
@@ -557,8 +557,8 @@ Partial Friend Class frmWBMain
                     Fit.NParms += 1S
                 Case System.Windows.Forms.CheckState.Unchecked
                     ' The parameter is to be held
-                    Fit.ParmsFitted(Row) = CTL_NOT_FITTED
-                    Fit.ParmsMap(Row) = CTL_NOT_FITTED
+                    Fit.ParmsFitted(Row) = NLLSQClass.ParmStatusEnum.NotFitted
+                    Fit.ParmsMap(Row) = NLLSQClass.ParmStatusEnum.NotFitted
             End Select
         Next I
 

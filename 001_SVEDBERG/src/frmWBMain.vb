@@ -97,6 +97,8 @@ Partial Friend Class frmWBMain
     Private Const DCDTPanels As Short = 2
     Private Const FitPanels As Short = 5
     Private mblnDoubleClickFlag As Boolean 'used to control double clicks on tree nodes
+    Private mblnLegendOn, mblnNoOffsetMessage, mblnNoRINMessage, mblnNoTinMessage As Boolean
+    Private mintLastDeletedPointIndex As Integer = -1, mintLastDeletedSetIndex As Integer = -1
 
     'constraint dialog-related
     Private ShownParms As Integer
