@@ -1,0 +1,49 @@
+Partial Friend Class frmWBMain
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Computes the confidence intervals of the current fit by the fit's ConfidenceSearchType:
+    ''' along the error-ellipse axes, along those and the parameter axes, by refitting, or by
+    ''' bootstrap or Monte Carlo rounds (Sigma kinds as standard deviations).
+    ''' </summary>
+    Private Sub cmdComputeConfidence_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdComputeConfidence.Click
+        Dim frmwait As New WaitForm
+        Dim Sigma As Boolean
+        Dim Noise As Single
+
+        Cursor = System.Windows.Forms.Cursors.WaitCursor
+        frmwait.Show()
+        With Fit
+            Sigma = .ConfidenceSearchType = NLLSQClass.ConfidenceSearchEnum.BootstrapSigma Or .ConfidenceSearchType = NLLSQClass.ConfidenceSearchEnum.MonteCarloSigma
+            Select Case .ConfidenceSearchType
+                Case NLLSQClass.ConfidenceSearchEnum.VectorAndAxes
+                    ComputeConfidence2(Me, frmwait)
+                Case NLLSQClass.ConfidenceSearchEnum.FullFit
+                    ComputeConfidenceIntervalsByFitting(Me, frmwait)
+                Case NLLSQClass.ConfidenceSearchEnum.BootstrapSigma, NLLSQClass.ConfidenceSearchEnum.BootstrapSearch
+                    BootStrap(.BootstrapRounds, Sigma, Me, frmwait)
+                Case NLLSQClass.ConfidenceSearchEnum.MonteCarloSigma, NLLSQClass.ConfidenceSearchEnum.MonteCarloSearch
+                    ' The noise added to the best fit is the fit's own rms deviation.
+                    Noise = .RMS
+                    MonteCarlo(.MonteCarloRounds, Sigma, Noise, Me, frmwait)
+                Case Else
+                    ComputeConfidenceIntervals(Me, frmwait)
+            End Select
+        End With
+        frmwait.Close()
+        Cursor = System.Windows.Forms.Cursors.Default
+
+        If Fit.ConfidenceIntervalsComputed Then
+            AddtoLog("Confidence intervals computed.")
+            IsDirty = True
+        End If
+        ReportFit(Me)
+        cmdGraphBootstrap.Enabled = Fit.ConfidenceIntervalsComputed And Fit.ConfidenceSearchType >= NLLSQClass.ConfidenceSearchEnum.BootstrapSigma
+        If Fit.ConfidenceSearchType >= NLLSQClass.ConfidenceSearchEnum.MonteCarloSigma Then
+            cmdGraphBootstrap.Text = "&Graph Monte Carlo results"
+        Else
+            cmdGraphBootstrap.Text = "&Graph bootstrap results"
+        End If
+    End Sub
+
+End Class
