@@ -46,4 +46,41 @@ Partial Friend Class frmWBMain
         End If
     End Sub
 
+    ''' <summary>
+    ''' Simulates a velocity run from ClaverieParms with the options chosen in ClavForm and loads
+    ''' the simulated scans as the data of this analysis, as after loading scan files.
+    ''' </summary>
+    Private Sub cmdClaverie_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClaverie.Click
+        Dim cform As New ClavForm
+        Dim CData(,) As Single
+        Dim etime() As Single = Nothing
+
+        gclvCurrentClavParms = ClaverieParms
+        If cform.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        Cursor = System.Windows.Forms.Cursors.WaitCursor
+        System.Windows.Forms.Application.DoEvents()
+        ClaverieParms = gclvCurrentClavParms
+        CData = ClaverieSimulation(ClaverieParms, etime)
+        With ClaverieParms
+            TransferClavData(CData, .RPM, etime, .S, .D, cform)
+            If ClaverieSummed Then TotalClaverieConcentration += .LoadC Else TotalClaverieConcentration = .LoadC
+        End With
+        cform.Dispose()
+        Fit.Data.Scans.IsClaverie = True
+        Fit.DataFromDirectory = ""
+
+        RestoreNewDataState(False)
+        LoadFileLists()
+        Fit.Data.Scans.CountUsedScans()
+        UpdateTreeStatus()
+        cmdAddMoreScans.Enabled = True
+        cmdReplaceScans.Enabled = True
+        cmdRemoveScans.Enabled = True
+        AddtoLog("Simulated " & Format(ClaverieParms.NumSets) & " scans (Claverie method): " & Fit.Data.Scans.Comment(0))
+        CheckSequenceStatus()
+        IsDirty = True
+        Cursor = System.Windows.Forms.Cursors.Default
+        cmdNext.Focus()
+    End Sub
+
 End Class
