@@ -133,11 +133,13 @@ Partial Public Class NLLSQClass
             FilePut(intFile, Weights)
 
         End If
-        FilePut(intFile, YFit)
-        ' UBound gives the first dimension's upper bound. When it exceeds NParms, PPt is cut down
-        ' to NParms by NParms and its contents are lost, e.g. upper bound 9 with NParms 4 gives a
+        ' YFit takes the shape of X and Y; one of another shape (not yet computed for this data
+        ' set, or simulated over NPts points) is written as zeros of that shape.
+        FilePut(intFile, If(UBound(YFit, 1) = MaxCount - 1 AndAlso UBound(YFit, 2) = NSets - 1, YFit, New Single(MaxCount - 1, NSets - 1) {}))
+        ' UBound gives the first dimension's upper bound. When it is not NParms - 1, PPt is remade
+        ' NParms by NParms and its contents are lost, e.g. upper bound 9 with NParms 4 gives a
         ' 4x4 array.
-        If UBound(PPt) > NParms Then ReDim PPt(NParms - 1, NParms - 1)
+        If UBound(PPt) <> NParms - 1 Then ReDim PPt(NParms - 1, NParms - 1)
         FilePut(intFile, PPt)
         FilePut(intFile, ParmsMap)
         FilePut(intFile, ParmsFitted)

@@ -1,0 +1,133 @@
+Imports System.IO
+Imports System.Runtime.CompilerServices
+Imports SVEDBERG
+
+Public Class SaveRestoreTests
+
+    Private Shared Function DataDir(<CallerFilePath> Optional Source As String = "") As String
+        Return Path.Combine(Path.GetDirectoryName(Source), "Data")
+    End Function
+
+    ''' <summary>Answers every question the program asks (new guesses, messages) with Yes.</summary>
+    Private Shared Function Answering() As System.Windows.Forms.Timer
+        Dim Answer As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                        If f.Modal Then f.DialogResult = DialogResult.Yes
+                                    Next
+                                End Sub
+        Answer.Start()
+        Return Answer
+    End Function
+
+    ''' <summary>
+    ''' A new analysis with the small scans loaded as the load step reads them and the data set
+    ''' made, left at the parameters page before anything is computed.
+    ''' </summary>
+    Private Shared Function NewAnalysis() As frmWBMain
+        TheProgram = "SVEDBERG"
+        TheProgramExeName = "SVEDBERG"
+        gfrmMainForm = New frmAnalMenu
+        gfrmMainForm.Show()
+        gfrmMainForm.mnuFileNew_Click(Nothing, EventArgs.Empty)
+        Dim frm As frmWBMain = gfrmCurrentfrmMain
+        With gfitCurrentFit.Data.Scans
+            gfitCurrentFit.DataFromDirectory = DataDir()
+            For Each FileName As String In Directory.GetFiles(DataDir(), "scan*.RA1").OrderBy(Function(f) f)
+                Dim Comment As String = "", RunTime, Revs, Code As Integer, W2t, Temper As Single
+                .ReadRawData(FileName, .CurrentIndex, Comment, RunTime, W2t, Revs, Temper, Code, False, 0, False, False)
+                .ScanList(.CurrentIndex) = Path.GetFileName(FileName)
+                .ScanDirectories(.CurrentIndex) = DataDir()
+                .ScansIncluded(.CurrentIndex) = True
+                .CurrentIndex += 1S
+                .HighestIndex = .CurrentIndex
+            Next
+            .SortScans()
+            .ScansLoaded = True
+            gfitCurrentFit.IsNewData = True
+            frm.cmdNext.PerformClick()          ' meniscus and data range
+            .MeniscusSet = True
+            frm.cmdNext.Enabled = True
+        End With
+        frm.cmdNext.PerformClick()              ' model
+        frm.cmdNext.PerformClick()              ' parameters
+        Return frm
+    End Function
+
+    ''' <summary>Saves Saved with SaveFit1 and reads the file back into a new analysis window.</summary>
+    Private Shared Function SaveAndRestore(ByVal Saved As WBFit) As WBFit
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "h8-" & Guid.NewGuid().ToString("N") & ".sved")
+        Saved.SaveFit1(FileName)
+        Assert.Equal(FileName, gfrmMainForm.mnuRecentFile(0).Text)
+        gfrmMainForm.mnuFileNew_Click(Nothing, EventArgs.Empty)
+        Dim Restored As WBFit = gfitCurrentFit
+        Assert.NotSame(Saved, Restored)
+        Restored.RestoreFit1(FileName, 0, 0!)
+        File.Delete(FileName)
+        Assert.False(Restored.WasAborted)
+        Assert.True(Restored.WasSaved)
+        Assert.Equal(FileName, Restored.SavedFileName)
+        Return Restored
+    End Function
+
+    Private Shared Sub AssertSameDataAndParameters(ByVal Saved As WBFit, ByVal Restored As WBFit)
+        Assert.Equal(Saved.Data.Scans.ScanList, Restored.Data.Scans.ScanList)
+        Assert.Equal(Saved.Data.Scans.RawY, Restored.Data.Scans.RawY)
+        Assert.Equal(Saved.Data.Scans.Meniscus, Restored.Data.Scans.Meniscus)
+        Assert.Equal(Saved.NSets, Restored.NSets)
+        Assert.Equal(Saved.SetCounts, Restored.SetCounts)
+        Assert.Equal(Saved.X, Restored.X)
+        Assert.Equal(Saved.Y, Restored.Y)
+        Assert.Equal(Saved.ModelNumber, Restored.ModelNumber)
+        Assert.Equal(Saved.NParms, Restored.NParms)
+        Assert.Equal(Saved.ParmsMap, Restored.ParmsMap)
+        Assert.Equal(Saved.Parms, Restored.Parms)
+    End Sub
+
+    <Fact>
+    Public Sub RestoringASavedFitGivesBackItsDataParametersAndResults()
+        Dim Answer = Answering()
+        Dim frm As frmWBMain = NewAnalysis()
+        frm.cmdNext.PerformClick()              ' fit
+        frm.cmdFit.PerformClick()
+        Dim Saved As WBFit = frm.Fit
+        Assert.True(Saved.FitCompleted)
+        Dim Restored As WBFit = SaveAndRestore(Saved)
+        Answer.Stop()
+
+        AssertSameDataAndParameters(Saved, Restored)
+        Assert.True(Restored.FitCompleted)
+        Assert.Equal(Saved.PPt, Restored.PPt)
+        Assert.Equal(Saved.YFit, Restored.YFit)
+        Assert.Equal(Saved.SSQ, Restored.SSQ, 6)
+        Assert.Equal(Saved.RMS, Restored.RMS, 6)
+    End Sub
+
+    <Fact>
+    Public Sub AnAnalysisSavedBeforeAnythingIsComputedIsRestored()
+        Dim Answer = Answering()
+        Dim Saved As WBFit = NewAnalysis().Fit
+        Assert.True(Saved.DataLoaded)
+        Assert.False(Saved.FunctionComputed)
+        Dim Restored As WBFit = SaveAndRestore(Saved)
+        Answer.Stop()
+
+        AssertSameDataAndParameters(Saved, Restored)
+        Assert.False(Restored.FitCompleted)
+    End Sub
+
+    <Fact>
+    Public Sub AScanFileIsNotRestoredAsAnAnalysis()
+        Dim Answer = Answering()
+        TheProgramExeName = "SVEDBERG"
+        gfrmMainForm = New frmAnalMenu
+        gfrmMainForm.Show()
+        gfrmMainForm.mnuFileNew_Click(Nothing, EventArgs.Empty)
+        Dim Fit As WBFit = gfitCurrentFit
+        Fit.RestoreFit1(Path.Combine(DataDir(), "scan1.RA1"), 0, 0!)
+        Answer.Stop()
+
+        Assert.True(Fit.WasAborted)
+        Assert.False(Fit.WasSaved)
+    End Sub
+End Class
