@@ -163,8 +163,8 @@ Partial Friend Class frmWBMain
             Exit Sub
         End If
 
-        ' With a completed fit on step 9, the report is redrawn so it fits the resized grid.
-        If CurrentStep = 9 And Fit.FitCompleted = True Then
+        ' With a completed fit on the results page, the report is redrawn so it fits the resized grid.
+        If CurrentStep = FitResultsPage And Fit.FitCompleted = True Then
             ReportFit(Me)
         End If
     End Sub
