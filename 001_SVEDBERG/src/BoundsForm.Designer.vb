@@ -44,7 +44,7 @@ Partial Class BoundsForm
         'Label2
         '
         Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(200, 9)
+        Me.Label2.Location = New System.Drawing.Point(190, 9)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(80, 17)
         Me.Label2.TabIndex = 1
@@ -53,7 +53,7 @@ Partial Class BoundsForm
         'Label3
         '
         Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(310, 9)
+        Me.Label3.Location = New System.Drawing.Point(300, 9)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(81, 17)
         Me.Label3.TabIndex = 2
@@ -64,12 +64,12 @@ Partial Class BoundsForm
         Me.Panel1.AutoScroll = True
         Me.Panel1.Location = New System.Drawing.Point(4, 32)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(420, 400)
+        Me.Panel1.Size = New System.Drawing.Size(440, 400)
         Me.Panel1.TabIndex = 3
         '
         'OkButton
         '
-        Me.OkButton.Location = New System.Drawing.Point(118, 442)
+        Me.OkButton.Location = New System.Drawing.Point(128, 442)
         Me.OkButton.Name = "OkButton"
         Me.OkButton.Size = New System.Drawing.Size(85, 30)
         Me.OkButton.TabIndex = 4
@@ -79,7 +79,7 @@ Partial Class BoundsForm
         '
         'cmdCancel
         '
-        Me.cmdCancel.Location = New System.Drawing.Point(226, 442)
+        Me.cmdCancel.Location = New System.Drawing.Point(236, 442)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(85, 30)
         Me.cmdCancel.TabIndex = 5
@@ -92,7 +92,7 @@ Partial Class BoundsForm
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.cmdCancel
-        Me.ClientSize = New System.Drawing.Size(428, 482)
+        Me.ClientSize = New System.Drawing.Size(448, 482)
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.Label2)
         Me.Controls.Add(Me.Label3)

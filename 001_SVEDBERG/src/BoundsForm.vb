@@ -1,6 +1,6 @@
 Public Class BoundsForm
     ''' <summary>
-    ''' One row per parameter in use (ParmsFitted not -2, as on the guess page): RowParm holds the
+    ''' One row per parameter in use (not NotFittable, as on the guess page): RowParm holds the
     ''' ParmBounds index of the row. Bounds are in external units, the units CheckBounds tests.
     ''' </summary>
     Private RowParm() As Integer
@@ -14,17 +14,18 @@ Public Class BoundsForm
         With gfitCurrentFit
             ReDim RowParm(.MaxParms - 1), txtLower(.MaxParms - 1), txtUpper(.MaxParms - 1)
             For i = 0 To .MaxParms - 1
-                If .ParmsFitted(i) <> -2 Then
+                If .ParmsFitted(i) <> NLLSQClass.ParmStatusEnum.NotFittable Then
                     RowParm(n) = i
+                    txtLower(n) = NewBoundBox(Label2.Left - Panel1.Left - 4, n, .ParmBounds(i, 0))
+                    txtUpper(n) = NewBoundBox(Label3.Left - Panel1.Left - 4, n, .ParmBounds(i, 1))
+                    txtUpper(n).TabIndex += 1
                     lbl = New Label()
                     lbl.AutoSize = False
-                    lbl.SetBounds(4, 4 + 28 * n, 186, 20)
+                    lbl.SetBounds(0, txtLower(n).Top, txtLower(n).Left - 6, txtLower(n).Height)
                     lbl.TextAlign = ContentAlignment.MiddleRight
                     lbl.Text = .ParmLabels(i)
                     If Len(.ParmUnits(i)) > 0 Then lbl.Text = lbl.Text & "  (" & .ParmUnits(i) & ")"
                     Panel1.Controls.Add(lbl)
-                    txtLower(n) = NewBoundBox(196, n, .ParmBounds(i, 0))
-                    txtUpper(n) = NewBoundBox(306, n, .ParmBounds(i, 1))
                     ToolTip1.SetToolTip(txtLower(n), "Lowest value allowed for " & .ParmLabels(i) & " during the fit")
                     ToolTip1.SetToolTip(txtUpper(n), "Highest value allowed for " & .ParmLabels(i) & " during the fit")
                     n += 1
@@ -39,13 +40,17 @@ Public Class BoundsForm
         ReDim Preserve RowParm(n - 1), txtLower(n - 1), txtUpper(n - 1)
     End Sub
 
+    ''' <summary>
+    ''' A box in row row under the heading at left. Sizes come from the headings and buttons as
+    ''' the form's font scaled them.
+    ''' </summary>
     Private Function NewBoundBox(ByVal left As Integer, ByVal row As Integer, ByVal bound As Single) As MyControls.FloatBox
         Dim box As New MyControls.FloatBox()
         box.FormatRounded = True
         box.SignificantFigures = 5
         box.TextAlign = HorizontalAlignment.Center
-        box.SetBounds(left, 2 + 28 * row, 100, 22)
-        box.TabIndex = 2 * row + If(left > 200, 1, 0)
+        box.SetBounds(left, 2 + row * OkButton.Height, Label3.Left - Label2.Left - 10, box.Height)
+        box.TabIndex = 2 * row
         box.Value = bound
         ' The text first shown; a box left as shown keeps its bound unrounded.
         box.Tag = box.Text

@@ -532,7 +532,7 @@ Partial Class Preferences
         Me.Label14.Name = "Label14"
         Me.Label14.Size = New System.Drawing.Size(300, 20)
         Me.Label14.TabIndex = 0
-        Me.Label14.Text = "Confidence level (0 to 1)"
+        Me.Label14.Text = "Confidence level (%)"
         '
         'txtConfidenceLevel
         '
@@ -540,7 +540,7 @@ Partial Class Preferences
         Me.txtConfidenceLevel.FormatString = ""
         Me.txtConfidenceLevel.FormatWithString = False
         Me.txtConfidenceLevel.Location = New System.Drawing.Point(330, 14)
-        Me.txtConfidenceLevel.LowerLimit = 0.5!
+        Me.txtConfidenceLevel.LowerLimit = 50.0!
         Me.txtConfidenceLevel.Name = "txtConfidenceLevel"
         Me.txtConfidenceLevel.NextControl = Nothing
         Me.txtConfidenceLevel.SignificantFigures = 5
@@ -548,9 +548,9 @@ Partial Class Preferences
         Me.txtConfidenceLevel.TabIndex = 1
         Me.txtConfidenceLevel.TestRange = True
         Me.txtConfidenceLevel.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.txtConfidenceLevel.UpperLimit = 0.9999!
-        Me.ToolTip1.SetToolTip(Me.txtConfidenceLevel, "Probability used for confidence intervals, e.g. 0.95")
-        Me.txtConfidenceLevel.Value = 0.5!
+        Me.txtConfidenceLevel.UpperLimit = 99.99!
+        Me.ToolTip1.SetToolTip(Me.txtConfidenceLevel, "Confidence level of the error limits, e.g. 95")
+        Me.txtConfidenceLevel.Value = 50.0!
         '
         'Label15
         '
@@ -558,7 +558,7 @@ Partial Class Preferences
         Me.Label15.Name = "Label15"
         Me.Label15.Size = New System.Drawing.Size(300, 20)
         Me.Label15.TabIndex = 2
-        Me.Label15.Text = "Convergence limit (change in variance)"
+        Me.Label15.Text = "Convergence factor (%)"
         '
         'txtConvergenceLimit
         '
@@ -566,7 +566,7 @@ Partial Class Preferences
         Me.txtConvergenceLimit.FormatString = ""
         Me.txtConvergenceLimit.FormatWithString = False
         Me.txtConvergenceLimit.Location = New System.Drawing.Point(330, 44)
-        Me.txtConvergenceLimit.LowerLimit = 1E-10!
+        Me.txtConvergenceLimit.LowerLimit = 1E-06!
         Me.txtConvergenceLimit.Name = "txtConvergenceLimit"
         Me.txtConvergenceLimit.NextControl = Nothing
         Me.txtConvergenceLimit.SignificantFigures = 5
@@ -574,9 +574,9 @@ Partial Class Preferences
         Me.txtConvergenceLimit.TabIndex = 3
         Me.txtConvergenceLimit.TestRange = True
         Me.txtConvergenceLimit.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.txtConvergenceLimit.UpperLimit = 1.0!
+        Me.txtConvergenceLimit.UpperLimit = 100.0!
         Me.ToolTip1.SetToolTip(Me.txtConvergenceLimit, "The fit has converged when the relative change in variance per degree of freedom is below this")
-        Me.txtConvergenceLimit.Value = 1E-10!
+        Me.txtConvergenceLimit.Value = 1E-06!
         '
         'Label16
         '
@@ -584,7 +584,7 @@ Partial Class Preferences
         Me.Label16.Name = "Label16"
         Me.Label16.Size = New System.Drawing.Size(300, 20)
         Me.Label16.TabIndex = 4
-        Me.Label16.Text = "Parameter accuracy (relative change)"
+        Me.Label16.Text = "Parameter precision (%)"
         '
         'txtParmsAccuracy
         '
@@ -592,7 +592,7 @@ Partial Class Preferences
         Me.txtParmsAccuracy.FormatString = ""
         Me.txtParmsAccuracy.FormatWithString = False
         Me.txtParmsAccuracy.Location = New System.Drawing.Point(330, 74)
-        Me.txtParmsAccuracy.LowerLimit = 1E-10!
+        Me.txtParmsAccuracy.LowerLimit = 1E-06!
         Me.txtParmsAccuracy.Name = "txtParmsAccuracy"
         Me.txtParmsAccuracy.NextControl = Nothing
         Me.txtParmsAccuracy.SignificantFigures = 5
@@ -600,9 +600,9 @@ Partial Class Preferences
         Me.txtParmsAccuracy.TabIndex = 5
         Me.txtParmsAccuracy.TestRange = True
         Me.txtParmsAccuracy.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-        Me.txtParmsAccuracy.UpperLimit = 1.0!
-        Me.ToolTip1.SetToolTip(Me.txtParmsAccuracy, "The fit has converged when no parameter changes by more than this fraction")
-        Me.txtParmsAccuracy.Value = 1E-10!
+        Me.txtParmsAccuracy.UpperLimit = 100.0!
+        Me.ToolTip1.SetToolTip(Me.txtParmsAccuracy, "The fit has converged when no parameter changes by more than this")
+        Me.txtParmsAccuracy.Value = 1E-06!
         '
         'Label17
         '

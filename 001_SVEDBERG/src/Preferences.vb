@@ -31,9 +31,9 @@ Public Class Preferences
             chkUseRainbow.Checked = .UseRainbow
             chkStartPreselect.Checked = .StartPreSelect
 
-            txtConfidenceLevel.Value = .ConfidenceLevel
-            txtConvergenceLimit.Value = .ConvergenceLimit
-            txtParmsAccuracy.Value = .ParmsAccuracy
+            txtConfidenceLevel.Value = 100 * .ConfidenceLevel
+            txtConvergenceLimit.Value = 100 * .ConvergenceLimit
+            txtParmsAccuracy.Value = 100 * .ParmsAccuracy
             txtHighCorrelation.Value = .HighCorrelation
             txtVeryHighCorrelation.Value = .VeryHighCorrelation
             spnMaxIterations.Value = .MaxIterations
@@ -83,9 +83,9 @@ Public Class Preferences
             .UseRainbow = chkUseRainbow.Checked
             .StartPreSelect = chkStartPreselect.Checked
 
-            .ConfidenceLevel = txtConfidenceLevel.Value
-            .ConvergenceLimit = txtConvergenceLimit.Value
-            .ParmsAccuracy = txtParmsAccuracy.Value
+            .ConfidenceLevel = txtConfidenceLevel.Value / 100
+            .ConvergenceLimit = txtConvergenceLimit.Value / 100
+            .ParmsAccuracy = txtParmsAccuracy.Value / 100
             .HighCorrelation = txtHighCorrelation.Value
             .VeryHighCorrelation = txtVeryHighCorrelation.Value
             .MaxIterations = CShort(spnMaxIterations.Value)

@@ -44,9 +44,9 @@ Partial Class s20wForm
         Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(12, 15)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(170, 17)
+        Me.Label1.Size = New System.Drawing.Size(180, 17)
         Me.Label1.TabIndex = 0
-        Me.Label1.Text = "Sample temperature (°C)"
+        Me.Label1.Text = "Sample temperature T (°C)"
         '
         'txtTemp
         '
@@ -69,9 +69,9 @@ Partial Class s20wForm
         Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(12, 47)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(280, 17)
+        Me.Label2.Size = New System.Drawing.Size(190, 17)
         Me.Label2.TabIndex = 2
-        Me.Label2.Text = "Solvent density at this temperature (g/mL)"
+        Me.Label2.Text = "Solvent density at T (g/mL)"
         '
         'txtDensity
         '
@@ -94,9 +94,9 @@ Partial Class s20wForm
         Me.Label3.AutoSize = True
         Me.Label3.Location = New System.Drawing.Point(12, 79)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(280, 17)
+        Me.Label3.Size = New System.Drawing.Size(190, 17)
         Me.Label3.TabIndex = 4
-        Me.Label3.Text = "Solvent viscosity at this temperature (cp)"
+        Me.Label3.Text = "Solvent viscosity at T (cp)"
         '
         'txtViscosity
         '
@@ -119,9 +119,9 @@ Partial Class s20wForm
         Me.Label4.AutoSize = True
         Me.Label4.Location = New System.Drawing.Point(12, 111)
         Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(270, 17)
+        Me.Label4.Size = New System.Drawing.Size(170, 17)
         Me.Label4.TabIndex = 6
-        Me.Label4.Text = "Solute vbar at this temperature (mL/g)"
+        Me.Label4.Text = "Solute vbar at T (mL/g)"
         '
         'txtVbar
         '
@@ -144,9 +144,9 @@ Partial Class s20wForm
         Me.chkCalcVbar20.AutoSize = True
         Me.chkCalcVbar20.Location = New System.Drawing.Point(15, 140)
         Me.chkCalcVbar20.Name = "chkCalcVbar20"
-        Me.chkCalcVbar20.Size = New System.Drawing.Size(300, 21)
+        Me.chkCalcVbar20.Size = New System.Drawing.Size(280, 21)
         Me.chkCalcVbar20.TabIndex = 8
-        Me.chkCalcVbar20.Text = "Calculate vbar at 20 °C from vbar at this temperature"
+        Me.chkCalcVbar20.Text = "Calculate vbar at 20 °C from vbar at T"
         Me.ToolTip1.SetToolTip(Me.chkCalcVbar20, "vbar(20 °C) = vbar(T) - 0.000425 (T - 20)")
         Me.chkCalcVbar20.UseVisualStyleBackColor = True
         '

@@ -74,6 +74,17 @@ Public Class MyPesgo
         End With
     End Sub
 
+    ''' <summary>
+    ''' An axis set to exponent form shows its numbers with its number of decimals, as its label
+    ''' format reads; other axes keep the graph's own numbers.
+    ''' </summary>
+    Protected Overrides Function Fmt(ByVal axis As Integer, ByVal v As Double, ByVal stp As Double, ByVal sc As Enums.ScaleControl, ByVal lg As Boolean) As String
+        Dim Scientific As Boolean = If(axis < 2, XAxisScientific, If(axis = 2, YAxisScientific, RYAxisScientific))
+        Dim Decimals As Integer = If(axis < 2, XTicDecimals, If(axis = 2, YTicDecimals, RYTicDecimals))
+        If lg Or Not Scientific Or v = 0 Then Return MyBase.Fmt(axis, v, stp, sc, lg)
+        Return v.ToString(If(Decimals > 0, "0." & New String("0"c, Decimals), "0") & "E-0")
+    End Function
+
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         MatchAxes()
         MyBase.OnPaint(e)

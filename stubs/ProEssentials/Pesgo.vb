@@ -121,7 +121,8 @@ Public Class Pesgo
         Next
         Return l
     End Function
-    Friend Function Fmt(v As Double, stp As Double, sc As Enums.ScaleControl, lg As Boolean) As String
+    ''' <summary>The text of one axis number; axis is 0 bottom, 1 top, 2 left, 3 right.</summary>
+    Protected Overridable Function Fmt(axis As Integer, v As Double, stp As Double, sc As Enums.ScaleControl, lg As Boolean) As String
         If lg Then Return If(PeGrid.Option.LogScaleExpLabels, "1E" & CInt(v).ToString(), (10 ^ v).ToString("G6"))
         If Math.Abs(v) < stp * 0.000001 Then v = 0
         If sc = Enums.ScaleControl.FixedWholeNumbers Then Return v.ToString("0")
@@ -142,7 +143,7 @@ Public Class Pesgo
             If grid Then g.DrawLine(Pens.LightGray, r.Left, y, r.Right, y)
             g.DrawLine(Pens.Black, x0, y, x0 + 5 * dir, y)
             If numbers Then
-                Dim t = Fmt(v, stp, sc, sp.Log)
+                Dim t = Fmt(If(right, 3, 2), v, stp, sc, sp.Log)
                 Dim w = g.MeasureString(t, Font).Width
                 g.DrawString(t, Font, Brushes.Black, If(right, x0 + 3, x0 - 3 - w), y - fh \ 2)
             End If
@@ -165,7 +166,7 @@ Public Class Pesgo
             If grid Then g.DrawLine(Pens.LightGray, x, r.Top, x, r.Bottom)
             g.DrawLine(Pens.Black, x, y0, x, y0 + 5 * dir)
             If numbers Then
-                Dim t = Fmt(v, stp, sc, sp.Log)
+                Dim t = Fmt(If(top, 1, 0), v, stp, sc, sp.Log)
                 Dim w = g.MeasureString(t, Font).Width
                 g.DrawString(t, Font, Brushes.Black, x - w / 2, If(top, y0 - fh - 2, y0 + 3))
             End If

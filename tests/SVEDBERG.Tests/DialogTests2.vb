@@ -49,10 +49,20 @@ Public Class DialogTests2
             .ScansLoaded = True
             gfitCurrentFit.IsNewData = True
         End With
+        frm.CheckSequenceStatus()
+        ' Message boxes on the way (new guesses?) are answered Yes.
+        Dim Yes As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Yes.Tick, Sub()
+                                 For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal AndAlso m.GetType().Assembly Is GetType(Form).Assembly).ToArray()
+                                     f.DialogResult = DialogResult.Yes
+                                 Next
+                             End Sub
+        Yes.Start()
         For i As Integer = 1 To Steps
             frm.cmdNext.PerformClick()
-            If i = 1 Then gfitCurrentFit.Data.Scans.MeniscusSet = True : frm.cmdNext.Enabled = True
+            If i = 1 Then gfitCurrentFit.Data.Scans.MeniscusSet = True : frm.CheckSequenceStatus()
         Next
+        Yes.Stop()
         Return frm
     End Function
 

@@ -45,9 +45,12 @@ Public Class SaveRestoreTests
             .SortScans()
             .ScansLoaded = True
             gfitCurrentFit.IsNewData = True
+            frm.LoadFileLists()
+            frm.CheckSequenceStatus()
             frm.cmdNext.PerformClick()          ' meniscus and data range
-            .MeniscusSet = True
-            frm.cmdNext.Enabled = True
+            frm.txtMeniscus.Text = "6"
+            .Meniscus = 6.0F : .MeniscusSet = True
+            frm.CheckSequenceStatus()
         End With
         frm.cmdNext.PerformClick()              ' model
         frm.cmdNext.PerformClick()              ' parameters
@@ -79,8 +82,6 @@ Public Class SaveRestoreTests
         Assert.Equal(Saved.X, Restored.X)
         Assert.Equal(Saved.Y, Restored.Y)
         Assert.Equal(Saved.ModelNumber, Restored.ModelNumber)
-        Assert.Equal(Saved.NParms, Restored.NParms)
-        Assert.Equal(Saved.ParmsMap, Restored.ParmsMap)
         Assert.Equal(Saved.Parms, Restored.Parms)
     End Sub
 
@@ -97,6 +98,9 @@ Public Class SaveRestoreTests
 
         AssertSameDataAndParameters(Saved, Restored)
         Assert.True(Restored.FitCompleted)
+        Assert.Equal(Saved.ParmsFitted, Restored.ParmsFitted)
+        Assert.Equal(Saved.NParms, Restored.NParms)
+        Assert.Equal(Saved.ParmsMap, Restored.ParmsMap)
         Assert.Equal(Saved.PPt, Restored.PPt)
         Assert.Equal(Saved.YFit, Restored.YFit)
         Assert.Equal(Saved.SSQ, Restored.SSQ, 6)
@@ -114,6 +118,61 @@ Public Class SaveRestoreTests
 
         AssertSameDataAndParameters(Saved, Restored)
         Assert.False(Restored.FitCompleted)
+    End Sub
+
+    <Fact>
+    Public Sub ASavedAnalysisReopensFromTheRecentFilesList()
+        Dim Answer = Answering()
+        Dim frm As frmWBMain = NewAnalysis()
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "h8-" & Guid.NewGuid().ToString("N") & ".sved")
+        frm.Fit.SaveFit1(FileName)
+        frm.Close()
+        gfrmMainForm.mnuRecentFile_Click(gfrmMainForm.mnuRecentFile(0), EventArgs.Empty)
+        Answer.Stop()
+        File.Delete(FileName)
+
+        Dim Reopened As frmWBMain = gfrmCurrentfrmMain
+        Assert.NotSame(frm, Reopened)
+        Assert.False(Reopened.Fit.WasAborted)
+        Assert.Equal(FileName, Reopened.Fit.SavedFileName)
+        Assert.Equal(FileName, Reopened.TreeRoot.Text)
+        AssertSameDataAndParameters(frm.Fit, Reopened.Fit)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsWritesTheAnalysisToTheFileNamedInTheSaveDialog()
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "h8-" & Guid.NewGuid().ToString("N") & ".sved")
+        ' Types the name into the save dialog and presses its Save button; other questions get Yes.
+        Dim Answer As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(g) g.Modal).ToArray()
+                                        Dim NameBox = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                        If NameBox Is Nothing Then f.DialogResult = DialogResult.Yes : Continue For
+                                        NameBox.Text = FileName
+                                        f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                                    Next
+                                End Sub
+        Answer.Start()
+        Dim Fit As WBFit = NewAnalysis().Fit
+        Fit.SaveFit("sved")
+        Answer.Stop()
+
+        Assert.False(Fit.WasAborted)
+        Assert.True(Fit.WasSaved)
+        Assert.Equal(FileName, Fit.SavedFileName)
+        Assert.True(File.Exists(FileName))
+        File.Delete(FileName)
+    End Sub
+
+    <Fact>
+    Public Sub CancellingSaveAsSavesNothing()
+        Dim Answer = Answering()
+        Dim Fit As WBFit = NewAnalysis().Fit
+        Fit.SaveFit("sved")
+        Answer.Stop()
+
+        Assert.True(Fit.WasAborted)
+        Assert.False(Fit.WasSaved)
     End Sub
 
     <Fact>

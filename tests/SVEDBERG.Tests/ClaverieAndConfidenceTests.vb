@@ -1,0 +1,41 @@
+Imports SVEDBERG
+
+''' <summary>The Claverie simulation and confidence-interval buttons, pressed as a user would.</summary>
+Public Class ClaverieAndConfidenceTests
+
+    <Fact>
+    Public Sub ClaverieButtonLoadsTheSimulatedScans()
+        Dim frm As frmWBMain = NewAnalysis(0, False)
+        WhenShown(Of ClavForm)(Sub(f)
+                                   f.txtNumSets.Value = 5
+                                   f.txtNumPts.Value = 201
+                                   f.optInt.Checked = True
+                                   f.OkButton.PerformClick()
+                               End Sub)
+        frm.cmdClaverie.PerformClick()
+        With gfitCurrentFit.Data.Scans
+            Assert.Equal(5, .HighestIndex)
+            Assert.Equal(5, frm.lstFileList.Items.Count)
+            Assert.Equal(201, .SetPoints(4))
+            Assert.True(.Interference)
+            ' The loading concentration stays on the plateau, below it near the base.
+            Assert.InRange(.RawY(100, 0), 0.9 * frm.ClaverieParms.LoadC, 1.01 * frm.ClaverieParms.LoadC)
+        End With
+        Assert.True(frm.IsDirty)
+    End Sub
+
+    <Fact>
+    Public Sub FStatisticSearchBracketsTheFittedValues()
+        Dim frm As frmWBMain = FittedAnalysis()
+        Dim Fit As WBFit = gfitCurrentFit
+        Assert.True(Fit.FitCompleted)
+        Fit.ConfidenceSearchType = NLLSQClass.ConfidenceSearchEnum.VectorOnly
+        frm.cmdComputeConfidence.PerformClick()
+        Assert.True(Fit.ConfidenceIntervalsComputed)
+        For j As Integer = 0 To Fit.NParms - 1
+            Dim Value As Single = Fit.Parms(Fit.ParmsMap(j))
+            Assert.True(Fit.ConfidenceIntervals(j, 0) < Value And Value < Fit.ConfidenceIntervals(j, 1), Fit.ParmLabels(Fit.ParmsMap(j)))
+        Next
+    End Sub
+
+End Class
