@@ -37,6 +37,7 @@ Partial Public Class NLLSQClass
         Else
             dlg.InitialDirectory = DataFromDirectory
         End If
+        On Error GoTo 0
 
         If dlg.ShowDialog() = DialogResult.OK Then
             SaveFit1(dlg.FileName)

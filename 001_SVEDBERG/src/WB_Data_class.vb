@@ -321,6 +321,7 @@ Public Class WB_Data_class
             End If
         End If
         BasePoints = gn + 1
+        ReDim Preserve BaseX(gn), BaseY(gn)
 
         Cursor.Current = Cursors.Default
 
