@@ -4,17 +4,6 @@
 ''' </summary>
 Public Class DialogTests1
 
-    Private Shared Sub ClickWhenShown(Of T As Form)(ByVal pick As Func(Of T, Button))
-        Dim tmr As New Timer With {.Interval = 10}
-        AddHandler tmr.Tick, Sub()
-                                 Dim dlg = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
-                                 If dlg Is Nothing Then Return
-                                 tmr.Dispose()
-                                 pick(dlg).PerformClick()
-                             End Sub
-        tmr.Start()
-    End Sub
-
     <Fact>
     Public Sub CloseAllWindows_DiscardAll_ClosesEveryUnsavedAnalysis()
         Dim menu As New frmAnalMenu
@@ -24,7 +13,7 @@ Public Class DialogTests1
             menu.mnuFileNew.PerformClick()
             gfrmCurrentfrmMain.IsDirty = True
         Next
-        ClickWhenShown(Of ClosingDialog)(Function(d) d.cmdDiscardAll)
+        WhenShown(Of ClosingDialog)(Sub(d) d.cmdDiscardAll.PerformClick())
         menu.mnuCloseAllWindows.PerformClick()
         Assert.Empty(menu.MdiChildren)
         menu.Dispose()
@@ -41,7 +30,7 @@ Public Class DialogTests1
             ReDim .Y(4999, 1)
         End With
         Clipboard.SetText("unchanged")
-        ClickWhenShown(Of CalcWait)(Function(w) w.cmdCancel)
+        WhenShown(Of CalcWait)(Sub(w) w.cmdCancel.PerformClick())
         CopyDataClip(3, False)
         Assert.Equal("unchanged", Clipboard.GetText())
         Assert.False(gfitCurrentFit.WasAborted)
@@ -55,10 +44,10 @@ Public Class DialogTests1
         Dim fit As New WBFit
         Try
             settings.ConfidenceLevel = 0.95F
-            ClickWhenShown(Of Preferences)(Function(p)
-                                               p.txtConfidenceLevel.Text = "90"
-                                               Return p.OkButton
-                                           End Function)
+            WhenShown(Of Preferences)(Sub(p)
+                                          p.txtConfidenceLevel.Text = "90"
+                                          p.OkButton.PerformClick()
+                                      End Sub)
             Using menu As New frmAnalMenu
                 menu.mnuPreferences.PerformClick()
             End Using

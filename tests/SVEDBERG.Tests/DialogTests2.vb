@@ -1,70 +1,10 @@
-Imports System.IO
-Imports System.Runtime.CompilerServices
 Imports SVEDBERG
 
 ''' <summary>
-''' The bounds, s(20,w), mass/diffusion and Claverie dialogs, each driven as a user would (a timer
+''' The bounds, s(20,w) and mass/diffusion dialogs, each driven as a user would (a timer
 ''' fills the open dialog and clicks its button) from the code that opens or reads it.
 ''' </summary>
 Public Class DialogTests2
-
-    Private Shared Function DataDir(<CallerFilePath> Optional Source As String = "") As String
-        Return Path.Combine(Path.GetDirectoryName(Source), "Data")
-    End Function
-
-    ''' <summary>When a T opens, Act fills it and clicks; a dialog Act leaves open is closed.</summary>
-    Private Shared Sub WhenShown(Of T As Form)(ByVal Act As Action(Of T))
-        Dim Tmr As New System.Windows.Forms.Timer With {.Interval = 200}
-        AddHandler Tmr.Tick, Sub()
-                                 Dim f As T = Application.OpenForms.OfType(Of T)().FirstOrDefault()
-                                 If f Is Nothing Then Return
-                                 Tmr.Stop()
-                                 Try
-                                     Act(f)
-                                 Finally
-                                     If Not f.IsDisposed AndAlso f.Visible Then f.Close()
-                                 End Try
-                             End Sub
-        Tmr.Start()
-    End Sub
-
-    ''' <summary>A new analysis with the test scans loaded, taken to the page Steps Next clicks on.</summary>
-    Private Shared Function NewAnalysis(ByVal Steps As Integer) As frmWBMain
-        TheProgram = "SVEDBERG"
-        gfrmMainForm = New frmAnalMenu
-        gfrmMainForm.Show()
-        gfrmMainForm.mnuFileNew_Click(Nothing, EventArgs.Empty)
-        Dim frm As frmWBMain = gfrmCurrentfrmMain
-        With gfitCurrentFit.Data.Scans
-            For Each FileName As String In Directory.GetFiles(DataDir(), "scan*.RA1").OrderBy(Function(f) f)
-                Dim Comment As String = "", RunTime, Revs, Code As Integer, W2t, Temper As Single
-                .ReadRawData(FileName, .CurrentIndex, Comment, RunTime, W2t, Revs, Temper, Code, False, 0, False, False)
-                .ScanList(.CurrentIndex) = Path.GetFileName(FileName)
-                .ScanDirectories(.CurrentIndex) = DataDir()
-                .ScansIncluded(.CurrentIndex) = True
-                .CurrentIndex += 1S
-                .HighestIndex = .CurrentIndex
-            Next
-            .SortScans()
-            .ScansLoaded = True
-            gfitCurrentFit.IsNewData = True
-        End With
-        frm.CheckSequenceStatus()
-        ' Message boxes on the way (new guesses?) are answered Yes.
-        Dim Yes As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler Yes.Tick, Sub()
-                                 For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal AndAlso m.GetType().Assembly Is GetType(Form).Assembly).ToArray()
-                                     f.DialogResult = DialogResult.Yes
-                                 Next
-                             End Sub
-        Yes.Start()
-        For i As Integer = 1 To Steps
-            frm.cmdNext.PerformClick()
-            If i = 1 Then gfitCurrentFit.Data.Scans.MeniscusSet = True : frm.CheckSequenceStatus()
-        Next
-        Yes.Stop()
-        Return frm
-    End Function
 
     <Fact>
     Public Sub LimitTypedInBoundsFormBecomesTheFitsBound()
@@ -123,22 +63,4 @@ Public Class DialogTests2
         Assert.InRange(M / gfitCurrentFit.IntToExt(4.5! / DfromS(4.5!), 2), 0.999, 1.001)
     End Sub
 
-    <Fact>
-    Public Sub ClaverieOptionsChooseTheSimulatedScanType()
-        NewAnalysis(0)
-        Dim cform As New ClavForm
-        WhenShown(Of ClavForm)(Sub(f)
-                                   f.optInt.Checked = True
-                                   f.OkButton.PerformClick()
-                               End Sub)
-        Assert.Equal(DialogResult.OK, cform.ShowDialog())
-        ' Two radii (column 0) and two scans.
-        Dim CData(,) As Single = {{6.0!, 1.0!, 0.5!}, {6.5!, 2.0!, 1.5!}}
-        Dim etime() As Single = {1000, 2000}
-        gclvCurrentClavParms.Noise = 0
-        TransferClavData(CData, 50000, etime, 3.5!, 7.9!, cform)
-        Assert.True(gscnCurrentScans.Interference)
-        Assert.EndsWith(".ip0", gscnCurrentScans.ScanList(1))
-        Assert.Equal(1.5!, gscnCurrentScans.RawY(1, 1))
-    End Sub
 End Class

@@ -1,56 +1,11 @@
 Imports System.Drawing.Printing
-Imports System.IO
-Imports System.Runtime.CompilerServices
 Imports SVEDBERG
 
 Public Class ReportTests
 
-    Private Shared Function DataDir(<CallerFilePath> Optional Source As String = "") As String
-        Return Path.Combine(Path.GetDirectoryName(Source), "Data")
-    End Function
-
     <Fact>
     Public Sub ReportOfAFitNamesEachFittedParameterWithItsValue()
-        ' Every question the program asks on the way (such as new initial guesses) is answered Yes.
-        Dim Answer As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Answer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                        If f.Modal Then f.DialogResult = DialogResult.Yes
-                                    Next
-                                End Sub
-        Answer.Start()
-        TheProgram = "SVEDBERG"
-        gfrmMainForm = New frmAnalMenu
-        gfrmMainForm.Show()
-        gfrmMainForm.mnuFileNew_Click(Nothing, EventArgs.Empty)
-        Dim frm As frmWBMain = gfrmCurrentfrmMain
-        ' Three small absorbance scans, read as the load step reads each chosen file.
-        With gfitCurrentFit.Data.Scans
-            gfitCurrentFit.DataFromDirectory = DataDir()
-            For Each FileName As String In Directory.GetFiles(DataDir(), "scan*.RA1").OrderBy(Function(f) f)
-                Dim Comment As String = "", RunTime, Revs, Code As Integer, W2t, Temper As Single
-                .ReadRawData(FileName, .CurrentIndex, Comment, RunTime, W2t, Revs, Temper, Code, False, 0, False, False)
-                .ScanList(.CurrentIndex) = Path.GetFileName(FileName)
-                .ScanDirectories(.CurrentIndex) = DataDir()
-                .ScansIncluded(.CurrentIndex) = True
-                .CurrentIndex += 1S
-                .HighestIndex = .CurrentIndex
-            Next
-            .SortScans()
-            .ScansLoaded = True
-            gfitCurrentFit.IsNewData = True
-            frm.LoadFileLists()
-            frm.CheckSequenceStatus()
-            frm.cmdNext.PerformClick()          ' meniscus and data range
-            frm.txtMeniscus.Text = "6"
-            .Meniscus = 6.0F : .MeniscusSet = True
-            frm.CheckSequenceStatus()
-        End With
-        frm.cmdNext.PerformClick()              ' model
-        frm.cmdNext.PerformClick()              ' parameters
-        frm.cmdNext.PerformClick()              ' fit
-        frm.cmdFit.PerformClick()               ' fits, logs the report and shows the results
-        Answer.Stop()
+        Dim frm As frmWBMain = FittedAnalysis()
 
         Dim Fit As WBFit = gfitCurrentFit
         Assert.True(Fit.FitCompleted)

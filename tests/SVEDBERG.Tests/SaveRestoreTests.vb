@@ -1,61 +1,7 @@
 Imports System.IO
-Imports System.Runtime.CompilerServices
 Imports SVEDBERG
 
 Public Class SaveRestoreTests
-
-    Private Shared Function DataDir(<CallerFilePath> Optional Source As String = "") As String
-        Return Path.Combine(Path.GetDirectoryName(Source), "Data")
-    End Function
-
-    ''' <summary>Answers every question the program asks (new guesses, messages) with Yes.</summary>
-    Private Shared Function Answering() As System.Windows.Forms.Timer
-        Dim Answer As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Answer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                        If f.Modal Then f.DialogResult = DialogResult.Yes
-                                    Next
-                                End Sub
-        Answer.Start()
-        Return Answer
-    End Function
-
-    ''' <summary>
-    ''' A new analysis with the small scans loaded as the load step reads them and the data set
-    ''' made, left at the parameters page before anything is computed.
-    ''' </summary>
-    Private Shared Function NewAnalysis() As frmWBMain
-        TheProgram = "SVEDBERG"
-        TheProgramExeName = "SVEDBERG"
-        gfrmMainForm = New frmAnalMenu
-        gfrmMainForm.Show()
-        gfrmMainForm.mnuFileNew_Click(Nothing, EventArgs.Empty)
-        Dim frm As frmWBMain = gfrmCurrentfrmMain
-        With gfitCurrentFit.Data.Scans
-            gfitCurrentFit.DataFromDirectory = DataDir()
-            For Each FileName As String In Directory.GetFiles(DataDir(), "scan*.RA1").OrderBy(Function(f) f)
-                Dim Comment As String = "", RunTime, Revs, Code As Integer, W2t, Temper As Single
-                .ReadRawData(FileName, .CurrentIndex, Comment, RunTime, W2t, Revs, Temper, Code, False, 0, False, False)
-                .ScanList(.CurrentIndex) = Path.GetFileName(FileName)
-                .ScanDirectories(.CurrentIndex) = DataDir()
-                .ScansIncluded(.CurrentIndex) = True
-                .CurrentIndex += 1S
-                .HighestIndex = .CurrentIndex
-            Next
-            .SortScans()
-            .ScansLoaded = True
-            gfitCurrentFit.IsNewData = True
-            frm.LoadFileLists()
-            frm.CheckSequenceStatus()
-            frm.cmdNext.PerformClick()          ' meniscus and data range
-            frm.txtMeniscus.Text = "6"
-            .Meniscus = 6.0F : .MeniscusSet = True
-            frm.CheckSequenceStatus()
-        End With
-        frm.cmdNext.PerformClick()              ' model
-        frm.cmdNext.PerformClick()              ' parameters
-        Return frm
-    End Function
 
     ''' <summary>Saves Saved with SaveFit1 and reads the file back into a new analysis window.</summary>
     Private Shared Function SaveAndRestore(ByVal Saved As WBFit) As WBFit
@@ -87,8 +33,8 @@ Public Class SaveRestoreTests
 
     <Fact>
     Public Sub RestoringASavedFitGivesBackItsDataParametersAndResults()
-        Dim Answer = Answering()
-        Dim frm As frmWBMain = NewAnalysis()
+        Dim Answer = AnsweringYes()
+        Dim frm As frmWBMain = NewAnalysis(3)
         frm.cmdNext.PerformClick()              ' fit
         frm.cmdFit.PerformClick()
         Dim Saved As WBFit = frm.Fit
@@ -109,8 +55,8 @@ Public Class SaveRestoreTests
 
     <Fact>
     Public Sub AnAnalysisSavedBeforeAnythingIsComputedIsRestored()
-        Dim Answer = Answering()
-        Dim Saved As WBFit = NewAnalysis().Fit
+        Dim Answer = AnsweringYes()
+        Dim Saved As WBFit = NewAnalysis(3).Fit
         Assert.True(Saved.DataLoaded)
         Assert.False(Saved.FunctionComputed)
         Dim Restored As WBFit = SaveAndRestore(Saved)
@@ -122,8 +68,8 @@ Public Class SaveRestoreTests
 
     <Fact>
     Public Sub ASavedAnalysisReopensFromTheRecentFilesList()
-        Dim Answer = Answering()
-        Dim frm As frmWBMain = NewAnalysis()
+        Dim Answer = AnsweringYes()
+        Dim frm As frmWBMain = NewAnalysis(3)
         Dim FileName As String = Path.Combine(Path.GetTempPath(), "h8-" & Guid.NewGuid().ToString("N") & ".sved")
         frm.Fit.SaveFit1(FileName)
         frm.Close()
@@ -153,7 +99,7 @@ Public Class SaveRestoreTests
                                     Next
                                 End Sub
         Answer.Start()
-        Dim Fit As WBFit = NewAnalysis().Fit
+        Dim Fit As WBFit = NewAnalysis(3).Fit
         Fit.SaveFit("sved")
         Answer.Stop()
 
@@ -166,8 +112,8 @@ Public Class SaveRestoreTests
 
     <Fact>
     Public Sub CancellingSaveAsSavesNothing()
-        Dim Answer = Answering()
-        Dim Fit As WBFit = NewAnalysis().Fit
+        Dim Answer = AnsweringYes()
+        Dim Fit As WBFit = NewAnalysis(3).Fit
         Fit.SaveFit("sved")
         Answer.Stop()
 
@@ -177,7 +123,7 @@ Public Class SaveRestoreTests
 
     <Fact>
     Public Sub AScanFileIsNotRestoredAsAnAnalysis()
-        Dim Answer = Answering()
+        Dim Answer = AnsweringYes()
         TheProgramExeName = "SVEDBERG"
         gfrmMainForm = New frmAnalMenu
         gfrmMainForm.Show()
