@@ -28,6 +28,10 @@ Partial Module Whole_boundary
             frm.lblCorrelationMessage.Visible = (NumHigh + NumHigh2 > 0)
             frm.lblCorrelationMessage.Text = "     Warning---there are " & Format(NumHigh + NumHigh2) & " parameters with cross-correlations > " _
                 & Format(.HighCorrelation) & " and " & Format(NumHigh2) & " parameters above " & Format(.VeryHighCorrelation)
+            ' The report, its copy and the cross-correlations can be had once the fit has run.
+            frm.cmdPrintReport.Enabled = .FitCompleted
+            frm.cmdSendReportToClipboard.Enabled = .FitCompleted
+            frm.cmdViewCorr.Enabled = .FitCompleted
         End With
     End Sub
 

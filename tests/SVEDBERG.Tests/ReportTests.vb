@@ -13,6 +13,7 @@ Public Class ReportTests
         ' The report written to the log after the fit, and the fitted parameters grid of the results page.
         Dim Grid As System.Data.DataTable = CType(frm.dgParmsFitted.DataSource, System.Data.DataTable)
         Assert.Equal(CInt(Fit.NParms), Grid.Rows.Count)
+        Assert.True(frm.cmdPrintReport.Enabled And frm.cmdSendReportToClipboard.Enabled And frm.cmdViewCorr.Enabled)
         For i As Integer = 0 To Fit.NParms - 1
             Dim j As Integer = Fit.ParmsMap(i)
             Dim Value As String = Format(Fit.IntToExt(Fit.Parms(j), j), Fit.ParmFormats(j))

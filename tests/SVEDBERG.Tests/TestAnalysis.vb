@@ -73,7 +73,9 @@ Friend Module TestAnalysis
         For i As Integer = 1 To Steps
             frm.cmdNext.PerformClick()
             If i = 1 Then
-                ' The meniscus found on the meniscus page is confirmed.
+                ' The test scans were simulated with the meniscus at 6 cm; it is typed in and confirmed.
+                frm.txtMeniscus.Text = "6"
+                gfitCurrentFit.Data.Scans.Meniscus = 6.0F
                 gfitCurrentFit.Data.Scans.MeniscusSet = True
                 frm.CheckSequenceStatus()
             End If
