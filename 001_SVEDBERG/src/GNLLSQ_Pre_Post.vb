@@ -384,6 +384,7 @@ AddInc2:
     Public Function FDifference2(ByVal Multiplier As Single, ByVal RangeGuess As Single, ByVal ParmIndex As Integer, ByVal DesiredF As Single, ByVal ssqmin As Double, ByVal BestParm As Single, ByVal frm As frmWBMain) As Single
         Dim fit As WBFit = gfitCurrentFit
         fit.Parms(ParmIndex) = BestParm + Multiplier * RangeGuess
+        fit.InitFitArrays() ' each refit needs the work arrays that the last one released
         PerformFit(frm)
         If fit.WasAborted Then Exit Function
         If Math.Abs(fit.SSQ / ssqmin) > 9.0E+37 Then
