@@ -67,6 +67,23 @@ Public Class SaveRestoreTests
     End Sub
 
     <Fact>
+    Public Sub ABaselineScanIsRestoredWithTheAnalysis()
+        Dim Answer = AnsweringYes()
+        Dim Saved As WBFit = NewAnalysis(3).Fit
+        Dim Read As Boolean
+        Saved.Data.ReadRawBaseline(Path.Combine(DataDir(), "scan1.RA1"), Read, False, 0)
+        Assert.True(Read)
+        Saved.Data.UseBaseline = True
+        Saved.Data.BaseName = "scan1.RA1"
+        Dim Restored As WBFit = SaveAndRestore(Saved)
+        Answer.Stop()
+
+        Assert.True(Restored.Data.UseBaseline)
+        Assert.Equal(Saved.Data.BasePoints, Restored.Data.BasePoints)
+        Assert.Equal(Saved.Data.BaseY, Restored.Data.BaseY)
+    End Sub
+
+    <Fact>
     Public Sub ASavedAnalysisReopensFromTheRecentFilesList()
         Dim Answer = AnsweringYes()
         Dim frm As frmWBMain = NewAnalysis(3)
