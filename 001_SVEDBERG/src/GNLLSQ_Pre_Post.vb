@@ -1593,6 +1593,7 @@ search1x:
         Array.Copy(fit.BoundFlags, TempBoundFlags, fit.NParms)
 
         ' Find out what critical F you are using
+        fit.CalcDesiredF()
         Dim temp As Single = fit.ConfidenceLevel
         Dim dfa As Single = fit.DesiredF
         If fit.ConfidenceLevel < 0.96 Then
@@ -1693,6 +1694,7 @@ search1x:
 
         Next
 
+        fit.NParms = Nparmsstart ' the held parameter's refits left it one short
         If fit.WasAborted Then GoTo conferr
         ' Now, make sure that the upper bound is higher than the lower bound.
         For j = 0 To fit.NParms - 1

@@ -24,18 +24,29 @@ Public Class ClaverieAndConfidenceTests
         Assert.True(frm.IsDirty)
     End Sub
 
-    <Fact>
-    Public Sub FStatisticSearchBracketsTheFittedValues()
+    ''' <summary>Computes the intervals of a fit of the test scans by Search; each must hold its fitted value.</summary>
+    Private Shared Sub IntervalsBracketTheFittedValues(ByVal Search As NLLSQClass.ConfidenceSearchEnum)
         Dim frm As frmWBMain = FittedAnalysis()
         Dim Fit As WBFit = gfitCurrentFit
         Assert.True(Fit.FitCompleted)
-        Fit.ConfidenceSearchType = NLLSQClass.ConfidenceSearchEnum.VectorOnly
+        Fit.ConfidenceSearchType = Search
         frm.cmdComputeConfidence.PerformClick()
         Assert.True(Fit.ConfidenceIntervalsComputed)
         For j As Integer = 0 To Fit.NParms - 1
             Dim Value As Single = Fit.Parms(Fit.ParmsMap(j))
             Assert.True(Fit.ConfidenceIntervals(j, 0) < Value And Value < Fit.ConfidenceIntervals(j, 1), Fit.ParmLabels(Fit.ParmsMap(j)))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub FStatisticSearchBracketsTheFittedValues()
+        IntervalsBracketTheFittedValues(NLLSQClass.ConfidenceSearchEnum.VectorOnly)
+    End Sub
+
+    ''' <summary>Each parameter held in turn while the others are refitted.</summary>
+    <Fact>
+    Public Sub RefittingSearchBracketsTheFittedValues()
+        IntervalsBracketTheFittedValues(NLLSQClass.ConfidenceSearchEnum.FullFit)
     End Sub
 
 End Class
