@@ -2637,7 +2637,7 @@ MCarlo3:
 
         Dim i, j, k As Integer
         Dim T As String
-        Dim Uncert, Uncert1, Uncert2 As Single
+        Dim Uncert1 As Single
 
         Dim fit As WBFit = gfitCurrentFit
         For i = 0 To fit.NParms - 1
@@ -2699,22 +2699,8 @@ MCarlo3:
             Else
                 ' There are no computed confidence limits
                 ' Here we compute the rough uncertainty from the covariance matrix and rms
-                If fit.IsWeighted Then
-                    ' Without intervals, the spread is sqrt|PPt(i,i)| times the residual scale. It
-                    ' is applied in internal units and converted in both directions, so an
-                    ' asymmetric transformation uses the wider side.
-                    Uncert = CSng(Math.Sqrt(Math.Abs(fit.PPt(i, i))) * Math.Sqrt(fit.SSQ / fit.GetNDF))
-                Else
-                    Uncert = CSng(Math.Sqrt(Math.Abs(fit.PPt(i, i))) * fit.RMS)
-                End If
-                Uncert1 = CSng(Math.Abs(fit.IntToExt(fit.Parms(j) + Uncert, j) - _
-                                fit.IntToExt(fit.Parms(j), j)))
-                Uncert2 = CSng(Math.Abs(fit.IntToExt(fit.Parms(j) - Uncert, j) - _
-                                fit.IntToExt(fit.Parms(j), j)))
-
-                If Uncert2 > Uncert1 Then
-                    Uncert1 = Uncert2
-                End If
+                ' Without intervals, the spread comes from the covariance matrix (ParmError).
+                Uncert1 = fit.ParmError(i)
                 T = Format(Uncert1, fit.ParmFormats(j))
                 StripNonNumeric(T)
 
