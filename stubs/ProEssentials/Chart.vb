@@ -213,6 +213,22 @@ Public MustInherit Class PeChart
     Friend Function LegendItemWidth(s As Integer) As Integer
         Return 34 + CInt(PeString.SubsetLabels(s).Length * Font.Size * 0.75)
     End Function
+    ''' <summary>How many rows a legend along the bottom takes in the width given.</summary>
+    Friend Function LegendRows(ents As List(Of Integer), width As Integer) As Integer
+        Dim rows = 1, x = 0
+        For Each s In ents
+            Dim w = LegendItemWidth(s)
+            If x > 0 AndAlso x + w > width - 12 Then rows += 1 : x = 0
+            x += w
+        Next
+        Return rows
+    End Function
+    ''' <summary>The width of a legend at the side: its widest entry.</summary>
+    Friend Function LegendWidth(ents As List(Of Integer)) As Integer
+        Dim w = 0
+        For Each s In ents : w = Math.Max(w, LegendItemWidth(s)) : Next
+        Return w
+    End Function
 
     ''' <summary>The plot rectangle of every axis, top to bottom, inside the bounds b.</summary>
     Friend Function AxisRects(b As Rectangle) As Rectangle()
@@ -234,16 +250,9 @@ Public MustInherit Class PeChart
             Dim ents = LegendEntries()
             If ents.Count > 0 Then
                 If Legend.Location = LegendLocation.Bottom Then
-                    Dim rows = 1, x = 0
-                    For Each s In ents
-                        Dim w = LegendItemWidth(s)
-                        If x > 0 AndAlso x + w > b.Width - 12 Then rows += 1 : x = 0
-                        x += w
-                    Next
-                    bottom -= rows * fh + 6
+                    bottom -= LegendRows(ents, b.Width) * fh + 6
                 Else
-                    Dim w = 0
-                    For Each s In ents : w = Math.Max(w, LegendItemWidth(s)) : Next
+                    Dim w = LegendWidth(ents)
                     If Legend.Location = LegendLocation.Right Then right -= w + 6 Else left += w + 6
                 End If
             End If
@@ -318,9 +327,7 @@ Public MustInherit Class PeChart
         Dim sz = TableSize(), rh = Font.Height + 2
         Dim x = If(t.Location = SGraphTALocation.InsideAxis, rs(0).Left + 6, b.Right - sz.Width - 6)
         If t.Location <> SGraphTALocation.InsideAxis AndAlso Legend.Show AndAlso Legend.Location = LegendLocation.Right AndAlso LegendEntries().Count > 0 Then
-            Dim lw = 0
-            For Each s In LegendEntries() : lw = Math.Max(lw, LegendItemWidth(s)) : Next
-            x -= lw + 6
+            x -= LegendWidth(LegendEntries()) + 6
         End If
         TableRect = New Rectangle(x, rs(0).Top + 6, sz.Width, sz.Height)
         If t.Border = TABorder.DropShadow Then g.FillRectangle(Brushes.Gray, New Rectangle(TableRect.X + 3, TableRect.Y + 3, TableRect.Width, TableRect.Height))

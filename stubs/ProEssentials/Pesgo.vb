@@ -348,16 +348,9 @@ Public Class Pesgo
         If ents.Count = 0 Then Return
         Dim fh = Font.Height, x As Integer, y As Integer
         If Legend.Location = LegendLocation.Bottom Then
-            Dim rows = 1, cx = 0
-            For Each s In ents
-                Dim w = LegendItemWidth(s)
-                If cx > 0 AndAlso cx + w > b.Width - 12 Then rows += 1 : cx = 0
-                cx += w
-            Next
-            x = b.Left + 6 : y = b.Bottom - 4 - rows * fh
+            x = b.Left + 6 : y = b.Bottom - 4 - LegendRows(ents, b.Width) * fh
         Else
-            Dim w = 0
-            For Each s In ents : w = Math.Max(w, LegendItemWidth(s)) : Next
+            Dim w = LegendWidth(ents)
             x = If(Legend.Location = LegendLocation.Right, b.Right - w - 4, b.Left + 4) : y = rs(0).Top
         End If
         For Each s In ents
