@@ -596,9 +596,9 @@ bandsError:
 		
 		
 		If Bars > 9 Then
-			' This gives Bars unchanged and turns off the bin-size search, so a caller asking for
-			' 10 or more bars gets exactly that count.
-			MaxFreq = 2 * Bars / 2
+			' This gives Bars rounded down to an even count and turns off the bin-size search, so a
+			' caller asking for 10 or more bars gets that many.
+			MaxFreq = 2 * (Bars \ 2)
 			OptimizeBarSize = False
 			
 		Else
@@ -619,8 +619,8 @@ bandsError:
 		ResidualHistogramScale = rMax
 		
 		' Starting from 200 bins, the loop shrinks the count by a factor of 1.5 or doubles it
-		' until the tallest bar holds 400 to 1200 residuals. For example, 200 becomes 133, then
-		' 89, because the implicit conversion to Integer rounds.
+		' until the tallest bar holds 400 to 1200 residuals. For example, 200 becomes 132, then
+		' 88: the count stays even, as the mirrored expected counts below need.
 		Do 
 			
 			ReDim ResidualFrequencies(MaxFreq - 1)
@@ -651,7 +651,7 @@ bandsError:
 			Next 
 			
 			If MaxBar < 400 Then
-				MaxFreq = 2 * (MaxFreq / 3)
+				MaxFreq = 2 * (MaxFreq \ 3)
 			ElseIf MaxBar > 1200 Then 
 				MaxFreq = 2 * MaxFreq
 			Else

@@ -92,7 +92,7 @@ Public Class ScanClass
 
 		' Each scan from index i onward moves down one slot, so the slot at i-1 is the one
 		' overwritten.
-		If i < HighestIndex - 1 Then
+		If i < HighestIndex Then
 			For k = i To HighestIndex - 1
 				j = k - 1
 				For j = 0 To MaxPtsPerSet - 1

@@ -15,8 +15,8 @@ Partial Module Whole_boundary
         Dim i, j, iset As Integer
 
         With gfitCurrentFit
-            iset = .Data.Scans.SetMap(i)
             For i = 0 To UBound(.Data.Scans.DespikedPoints)
+                iset = .Data.Scans.SetMap(i)
                 For j = 0 To .Data.Scans.DespikedPoints(i) - 1
                     ' If no point qualifies, the stored end keeps its previous value.
                     If .Data.Scans.DespikedX(j, i) >= .FitRMin Then

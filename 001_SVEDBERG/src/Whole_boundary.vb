@@ -609,7 +609,7 @@ MyHandler:
 
                 Next I
 
-                If .DoTIN Then
+                If .DoTIN Or .DoRIN Then
 
                     .ParmsFitted(20) = -2
                     .ParmsFitted(21) = -1

@@ -389,7 +389,7 @@ Partial Friend Class frmWBMain
 
     Private Sub txtParmGuess_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 
-        Dim Index As Integer = CInt(CType(eventSender, TextBox).Tag)
+        Dim Index As Integer = Array.IndexOf(txtParmGuess, eventSender)
         Dim intParmIndex As Integer
         Dim sngTempValue As Double
         Dim strFormat As String
@@ -397,7 +397,7 @@ Partial Friend Class frmWBMain
         If mblnSettingButtons Then Exit Sub
         On Error Resume Next
 
-        ' The sender's Tag selects the text box, and that box's own Tag holds the parameter index.
+        ' The sender's place in txtParmGuess selects the text box, and its Tag holds the parameter index.
         intParmIndex = CShort(Val(txtParmGuess(Index).Tag))
         Unhighlight(txtParmGuess(Index))
         strFormat = StripForm(Fit.ParmFormats(intParmIndex))

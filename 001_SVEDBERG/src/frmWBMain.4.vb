@@ -304,6 +304,7 @@ Partial Friend Class frmWBMain
         cmdCancelFit.Enabled = True
         ' initiate the fitting--repeatedly call the fitting loop until the fit converges or it is aborted
         If Not Fit.DoingFit Then
+            Fit.InitFitArrays() ' a finished fit released its work arrays
             Fit.Iterations = 0
             Fit.DoingFit = True
         End If
@@ -534,6 +535,7 @@ Partial Friend Class frmWBMain
 
             ' initiate the fitting--repeatedly call the fitting loop until the fit converges or it is aborted
             If Not .DoingFit Then
+                .InitFitArrays() ' a finished fit released its work arrays
                 .InitFitVariables()
                 .Iterations = 0
                 .DoingFit = True

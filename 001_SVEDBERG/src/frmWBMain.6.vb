@@ -191,8 +191,8 @@ Partial Friend Class frmWBMain
 
     Private Sub txtParmGuess_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
         Dim keyAscii As Short = CShort(Asc(eventArgs.KeyChar))
-        ' The box index is taken from its Tag, which must hold the array position.
-        Dim Index As Integer = CInt(CType(eventSender, System.Windows.Forms.TextBox).Tag)
+        ' The box index is its place in txtParmGuess (its Tag holds the parameter index).
+        Dim Index As Integer = Array.IndexOf(txtParmGuess, eventSender)
         Floatin(keyAscii, txtParmGuess(Index))
         ' Esc flags the fit as aborted but moves focus exactly like Enter. The order is: the
         ' parameter's check box if enabled and visible, else the next enabled guess box, else

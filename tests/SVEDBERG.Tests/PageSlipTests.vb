@@ -1,0 +1,111 @@
+Imports SVEDBERG
+
+''' <summary>Slips in the pages' own code that gave wrong results, each tried as a user would.</summary>
+Public Class PageSlipTests
+
+    <Fact>
+    Public Sub DeletingTheSecondToLastScanShiftsTheLastScanDown()
+        Dim frm As frmWBMain = NewAnalysis()
+        With gfitCurrentFit.Data.Scans
+            Dim LastName As String = .ScanList(2), LastTime As Single = .ElapsedTime(2), LastY As Single = .RawY(50, 2)
+            frm.cmdRemoveScans.Enabled = True      ' as the load button leaves it
+            frm.lstFileList.SetSelected(1, True)
+            frm.cmdRemoveScans.PerformClick()
+            Assert.Equal(2S, .HighestIndex)
+            Assert.Equal(LastName, .ScanList(1))
+            Assert.Equal(LastTime, .ElapsedTime(1))
+            Assert.Equal(LastY, .RawY(50, 1))
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub LimitingTheBuildupKeepsEveryScansPoints()
+        Dim frm As frmWBMain = NewAnalysis(1)
+        Dim Answer = AnsweringYes()
+        frm.chkLimitBuildup.Checked = True
+        frm.cmdNext.PerformClick()
+        Answer.Dispose()
+        With gfitCurrentFit
+            For j As Integer = 1 To .NSets - 1
+                Assert.Equal(.SetCounts(0), .SetCounts(j))
+            Next
+            Assert.True(.SetCounts(0) > 2)
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Normal residuals (3000, in 3 sets): the bin-count search and a chosen count of bins each
+    ''' give an even count whose expected counts follow the normal curve in every bin.
+    ''' </summary>
+    <Fact>
+    Public Sub ResidualHistogramExpectsNormalCountsInEveryBin()
+        Dim Fit As WBFit = NewAnalysis(0, False).Fit
+        Dim Rnd As New System.Random(1), SumSq As Double
+        Fit.NSets = 3 : Fit.NPts = 3000 : Fit.SetCounts = {1000S, 1000S, 1000S}
+        ReDim Fit.Resid(999, 2)
+        For i As Integer = 0 To 2999
+            Fit.Resid(i Mod 1000, i \ 1000) = CSng(0.004 * Math.Sqrt(-2 * Math.Log(1 - Rnd.NextDouble())) * Math.Cos(2 * Math.PI * Rnd.NextDouble()))
+            SumSq += Fit.Resid(i Mod 1000, i \ 1000) ^ 2
+        Next
+        Fit.RMS = CSng(Math.Sqrt(SumSq / 3000))
+        For Each Bars As Integer In {0, 11}
+            Fit.CalcH(Bars)
+            Assert.Equal(0, Bars Mod 2)
+            Assert.All(Fit.ExpectedResidualFrequencies, Sub(e) Assert.True(e > 0))
+            Assert.InRange(Fit.HScore, 0!, 0.05!)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ATypedMeniscusGuessIsUsed()
+        Dim frm As frmWBMain = NewAnalysis(3)
+        Dim Box As MyControls.FloatBox = frm.txtParmGuess.First(Function(b) CStr(b.Tag) = "18")
+        ' The box is entered, the value typed, Enter pressed and the box left.
+        For Each Handler As String In {"OnEnter", "OnKeyPress", "OnLeave"}
+            If Handler = "OnKeyPress" Then Box.Text = "6.01"
+            Dim e As EventArgs = If(Handler = "OnKeyPress", New KeyPressEventArgs(ChrW(13)), EventArgs.Empty)
+            GetType(Control).GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {e})
+        Next
+        Assert.False(frm.IsDisposed)
+        Assert.Equal(6.01!, gfitCurrentFit.Parms(18))
+    End Sub
+
+    <Fact>
+    Public Sub AFitWithRadiallyInvariantNoiseCompletes()
+        Dim frm As frmWBMain = NewAnalysis(2)
+        Dim Answer = AnsweringYes()
+        frm.chkRIN.Checked = True
+        frm.cmdNext.PerformClick()
+        frm.cmdNext.PerformClick()
+        frm.cmdFit.PerformClick()
+        Answer.Dispose()
+        Assert.True(gfitCurrentFit.DoRIN)
+        Assert.True(gfitCurrentFit.FitCompleted)
+    End Sub
+
+    <Fact>
+    Public Sub AFittedAnalysisCanBeFittedAgain()
+        Dim frm As frmWBMain = FittedAnalysis()
+        Dim Fitted As Single() = CType(gfitCurrentFit.Parms.Clone(), Single())
+        Dim Answer = AnsweringYes()
+        frm.cmdBack.PerformClick()
+        frm.cmdFit.PerformClick()
+        Answer.Dispose()
+        Assert.Equal(2, Split(frm.rtbLog.Text, "Fit Completed").Length - 1)
+        Assert.Equal(Fitted(1), gfitCurrentFit.Parms(1), 3)
+        ' Saved, reopened from the recent list and fitted again.
+        Dim FileName As String = IO.Path.Combine(IO.Path.GetTempPath(), "h12-" & Guid.NewGuid().ToString("N") & ".sved")
+        frm.Fit.SaveFit1(FileName)
+        frm.Close()
+        Answer = AnsweringYes()
+        gfrmMainForm.mnuRecentFile_Click(gfrmMainForm.mnuRecentFile(0), EventArgs.Empty)
+        IO.File.Delete(FileName)
+        Dim Reopened As frmWBMain = gfrmCurrentfrmMain
+        Reopened.cmdBack.PerformClick()
+        Reopened.cmdFit.PerformClick()
+        Answer.Dispose()
+        Assert.Equal(1, Split(Reopened.rtbLog.Text, "Fit Completed").Length - Split(frm.rtbLog.Text, "Fit Completed").Length)
+        Assert.Equal(Fitted(1), Reopened.Fit.Parms(1), 3)
+    End Sub
+
+End Class
