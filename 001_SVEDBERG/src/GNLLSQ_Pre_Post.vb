@@ -85,7 +85,7 @@ Module GNLLSQ_Pre_Post
                 Else
                     ' Run-time errors while restoring the normal look are ignored.
                     On Error Resume Next
-                    frm.txtCurValue(i).BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+                    frm.txtCurValue(i).BackColor = System.Drawing.SystemColors.HighlightText
                     frm.ToolTip1.SetToolTip(frm.txtCurValue(i), "Present value of this parameter")
                     On Error GoTo 0
                 End If

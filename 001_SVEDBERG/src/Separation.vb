@@ -660,6 +660,7 @@ Module FILELIST
         Next i
 
         My.Settings.RecentFiles.Item(0) = OpenFileName
+        My.Settings.RecentFiles = My.Settings.RecentFiles
 
     End Sub
 
@@ -676,6 +677,7 @@ Module FILELIST
             End If
 
         Next i
+        My.Settings.RecentFiles = My.Settings.RecentFiles
 
     End Sub
 

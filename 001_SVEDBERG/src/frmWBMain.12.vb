@@ -615,7 +615,7 @@ nextdisk:
     Private Sub mnuFileListContext_Popup(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles mnuFileListContext.Opening
         ' Header display and editing need a selected scan when the menu is opened from the file
         ' list.
-        If Me.mnuFileListContext.SourceControl Is Me.lstFileList And Me.lstFileList.SelectedIndex = -1 Then
+        If Me.lstFileList.SelectedIndex = -1 Then
             Me.mnuShowHeader.Enabled = False
             Me.mnuEditScan.Enabled = False
         Else
@@ -627,7 +627,7 @@ nextdisk:
     Private Sub mnuShowHeader_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuShowHeader.Click
         Dim i As Integer
         Dim TheBigBox As New InfoBox
-        If Me.mnuFileListContext.SourceControl Is Me.lstFileList And Me.lstFileList.SelectedIndex >= 0 Then
+        If Me.lstFileList.SelectedIndex >= 0 Then
             With Me.lstFileList
                 i = .SelectedIndex
                 ' The box is placed at half the list's width to the right of the list's left edge,
@@ -646,7 +646,7 @@ nextdisk:
         Dim LastState As FormWindowState
         Dim eInfo As System.IO.FileInfo
         Dim fntNew As System.IO.FileInfo
-        If Me.mnuFileListContext.SourceControl Is Me.lstFileList And Me.lstFileList.SelectedIndex >= 0 Then
+        If Me.lstFileList.SelectedIndex >= 0 Then
             scanindex = Me.lstFileList.SelectedIndex
         End If
         FileName = Me.Fit.Data.Scans.ScanDirectories(scanindex) & Path.DirectorySeparatorChar & Me.Fit.Data.Scans.ScanList(scanindex)

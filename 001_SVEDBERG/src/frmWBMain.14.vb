@@ -528,7 +528,7 @@ Partial Friend Class frmWBMain
 
     End Sub
 
-    Private Sub chkTIN_CheckStateChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles chkTIN.CheckStateChanged
+    Private Sub chkTIN_CheckedChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles chkTIN.CheckedChanged
         If IsInitializing Then Exit Sub
         If mblnSettingButtons Then Exit Sub
         With Fit

@@ -461,7 +461,7 @@ Partial Friend Class frmWBMain
                 Next
             End If
         End If
-        txtCurValue(Fit.NParms).BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+        txtCurValue(Fit.NParms).BackColor = System.Drawing.SystemColors.HighlightText
 
         'show names and display results if any(for Yes/No only)
         If Fit.FitCompleted = False Then
@@ -474,7 +474,7 @@ Partial Friend Class frmWBMain
             lblParmName(I).Text = Fit.ParmLabels(RowA)
             txtCurValue(I).Text = Format(Fit.IntToExt(Fit.Parms(RowA), RowA), Fit.ParmFormats(RowA))
             txtPrevValue(I).Text = "" 'PrevParms always saved in internal coordinates
-            txtCurValue(I).BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000E)
+            txtCurValue(I).BackColor = System.Drawing.SystemColors.HighlightText
         Next I
 
         '*****   chi squared line  *****
