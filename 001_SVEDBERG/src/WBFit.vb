@@ -779,9 +779,11 @@ FcnError:
         ExtendedTINExists = False
     End Sub
     ''' <summary>
-    ''' A change of the data (scans, meniscus, range, points) makes every result of the fit stale.
+    ''' A change of the data (scans, meniscus, range, points) makes the fit data stale, so that
+    ''' they are built again from the new settings, and every result of the fit with them.
     ''' </summary>
     Sub InvalidateFitData()
+        DataLoaded = False
         InvalidateFitResults()
     End Sub
     ''' <summary>

@@ -143,7 +143,9 @@ Namespace LarcomAndYoung.Windows.Forms
 
         Private Sub ScaleControls(ByVal parent As Control, ByVal fx As Double, ByVal fy As Double)
             For Each c As Control In parent.Controls
-                Dim lay As Layout = mLayouts(c)
+                Dim lay As Layout = Nothing
+                ' A control never recorded (such as Mono's implicit scroll bars) is left as it is.
+                If Not mLayouts.TryGetValue(c, lay) Then Continue For
                 Dim NewTop As Integer = CInt(lay.Bounds.Top * fy)
                 Dim NewLeft As Integer = CInt(lay.Bounds.Left * fx)
                 Dim NewWidth As Integer = CInt(lay.Bounds.Width * fx)

@@ -108,4 +108,18 @@ Public Class PageSlipTests
         Assert.Equal(Fitted(1), Reopened.Fit.Parms(1), 3)
     End Sub
 
+    ''' <summary>Back on the meniscus page, a new data end rebuilds the fit data over the new range.</summary>
+    <Fact>
+    Public Sub ANewDataEndRebuildsTheFitData()
+        Dim frm As frmWBMain = NewAnalysis(2)
+        frm.cmdBack.PerformClick()
+        frm.txtBaseCutoff.Text = "6.8"
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.txtBaseCutoff, {EventArgs.Empty})
+        frm.cmdNext.PerformClick()
+        With gfitCurrentFit
+            Assert.Equal(6.8!, .FitRMax)
+            Assert.InRange(.X(.SetCounts(0) - 1, 0), 6.78!, 6.8!)
+        End With
+    End Sub
+
 End Class
