@@ -2,15 +2,19 @@ Partial Friend Class frmWBMain
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Computes the confidence intervals of the current fit by the fit's ConfidenceSearchType:
-    ''' along the error-ellipse axes, along those and the parameter axes, by refitting, or by
-    ''' bootstrap or Monte Carlo rounds (Sigma kinds as standard deviations).
+    ''' Computes the confidence intervals of the current fit by the ConfidenceSearchType chosen in
+    ''' ConfidenceForm (with its rounds): along the error-ellipse axes, along those and the
+    ''' parameter axes, by refitting, or by bootstrap or Monte Carlo rounds (Sigma kinds as
+    ''' standard deviations). Cancel in the dialog computes nothing.
     ''' </summary>
     Private Sub cmdComputeConfidence_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdComputeConfidence.Click
         Dim frmwait As New WaitForm
         Dim Sigma As Boolean
         Dim Noise As Single
+        Dim cform As New ConfidenceForm
 
+        If cform.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        cform.Dispose()
         Cursor = System.Windows.Forms.Cursors.WaitCursor
         frmwait.Show()
         With Fit

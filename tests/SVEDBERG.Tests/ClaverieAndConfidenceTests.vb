@@ -24,12 +24,15 @@ Public Class ClaverieAndConfidenceTests
         Assert.True(frm.IsDirty)
     End Sub
 
-    ''' <summary>Computes the intervals of a fit of the test scans by Search; each must hold its fitted value.</summary>
-    Private Shared Sub IntervalsBracketTheFittedValues(ByVal Search As NLLSQClass.ConfidenceSearchEnum)
+    ''' <summary>Computes the intervals of a fit of the test scans by the method Search picks in the dialog; each must hold its fitted value.</summary>
+    Private Shared Sub IntervalsBracketTheFittedValues(ByVal Search As Func(Of ConfidenceForm, RadioButton))
         Dim frm As frmWBMain = FittedAnalysis()
         Dim Fit As WBFit = gfitCurrentFit
         Assert.True(Fit.FitCompleted)
-        Fit.ConfidenceSearchType = Search
+        WhenShown(Of ConfidenceForm)(Sub(f)
+                                         Search(f).Checked = True
+                                         f.OkButton.PerformClick()
+                                     End Sub)
         frm.cmdComputeConfidence.PerformClick()
         Assert.True(Fit.ConfidenceIntervalsComputed)
         For j As Integer = 0 To Fit.NParms - 1
@@ -40,13 +43,32 @@ Public Class ClaverieAndConfidenceTests
 
     <Fact>
     Public Sub FStatisticSearchBracketsTheFittedValues()
-        IntervalsBracketTheFittedValues(NLLSQClass.ConfidenceSearchEnum.VectorOnly)
+        IntervalsBracketTheFittedValues(Function(f) f.optVectorOnly)
     End Sub
 
     ''' <summary>Each parameter held in turn while the others are refitted.</summary>
     <Fact>
     Public Sub RefittingSearchBracketsTheFittedValues()
-        IntervalsBracketTheFittedValues(NLLSQClass.ConfidenceSearchEnum.FullFit)
+        IntervalsBracketTheFittedValues(Function(f) f.optFullFit)
+    End Sub
+
+    ''' <summary>Bootstrap chosen in the dialog with 20 rounds refits 20 times and offers the graph of them.</summary>
+    <Fact>
+    Public Sub BootstrapChosenInTheDialogRunsItsRounds()
+        Dim frm As frmWBMain = FittedAnalysis()
+        Dim Fit As WBFit = gfitCurrentFit
+        WhenShown(Of ConfidenceForm)(Sub(f)
+                                         f.optBootstrapSigma.Checked = True
+                                         f.txtRounds.Value = 20
+                                         f.OkButton.PerformClick()
+                                     End Sub)
+        ' A round whose rms is well above the mean brings up a warning, answered.
+        Dim Yes As System.Windows.Forms.Timer = AnsweringYes()
+        frm.cmdComputeConfidence.PerformClick()
+        Yes.Dispose()
+        Assert.True(Fit.ConfidenceIntervalsComputed)
+        Assert.Equal(20, Fit.ParameterSets.GetLength(1))
+        Assert.True(frm.cmdGraphBootstrap.Enabled)
     End Sub
 
 End Class
