@@ -13,8 +13,9 @@ Partial Friend Class frmWBMain
         Dim Noise As Single
         Dim cform As New ConfidenceForm
 
-        If cform.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        Dim Answer As DialogResult = cform.ShowDialog()
         cform.Dispose()
+        If Answer <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         Cursor = System.Windows.Forms.Cursors.WaitCursor
         frmwait.Show()
         With Fit
