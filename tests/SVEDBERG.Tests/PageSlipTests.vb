@@ -94,13 +94,8 @@ Public Class PageSlipTests
         Assert.Equal(2, Split(frm.rtbLog.Text, "Fit Completed").Length - 1)
         Assert.Equal(Fitted(1), gfitCurrentFit.Parms(1), 3)
         ' Saved, reopened from the recent list and fitted again.
-        Dim FileName As String = IO.Path.Combine(IO.Path.GetTempPath(), "h12-" & Guid.NewGuid().ToString("N") & ".sved")
-        frm.Fit.SaveFit1(FileName)
-        frm.Close()
         Answer = AnsweringYes()
-        gfrmMainForm.mnuRecentFile_Click(gfrmMainForm.mnuRecentFile(0), EventArgs.Empty)
-        IO.File.Delete(FileName)
-        Dim Reopened As frmWBMain = gfrmCurrentfrmMain
+        Dim Reopened As frmWBMain = ReopenedFromRecentList(frm)
         Reopened.cmdBack.PerformClick()
         Reopened.cmdFit.PerformClick()
         Answer.Dispose()

@@ -87,14 +87,10 @@ Public Class SaveRestoreTests
     Public Sub ASavedAnalysisReopensFromTheRecentFilesList()
         Dim Answer = AnsweringYes()
         Dim frm As frmWBMain = NewAnalysis(3)
-        Dim FileName As String = Path.Combine(Path.GetTempPath(), "h8-" & Guid.NewGuid().ToString("N") & ".sved")
-        frm.Fit.SaveFit1(FileName)
-        frm.Close()
-        gfrmMainForm.mnuRecentFile_Click(gfrmMainForm.mnuRecentFile(0), EventArgs.Empty)
+        Dim FileName As String = Nothing
+        Dim Reopened As frmWBMain = ReopenedFromRecentList(frm, FileName)
         Answer.Stop()
-        File.Delete(FileName)
 
-        Dim Reopened As frmWBMain = gfrmCurrentfrmMain
         Assert.NotSame(frm, Reopened)
         Assert.False(Reopened.Fit.WasAborted)
         Assert.Equal(FileName, Reopened.Fit.SavedFileName)

@@ -84,6 +84,16 @@ Friend Module TestAnalysis
         Return frm
     End Function
 
+    ''' <summary>Saves frm's analysis to a new file (its name in FileName), closes frm and opens the file from the recent list.</summary>
+    Friend Function ReopenedFromRecentList(ByVal frm As frmWBMain, Optional ByRef FileName As String = Nothing) As frmWBMain
+        FileName = Path.Combine(Path.GetTempPath(), "h8-" & Guid.NewGuid().ToString("N") & ".sved")
+        frm.Fit.SaveFit1(FileName)
+        frm.Close()
+        gfrmMainForm.mnuRecentFile_Click(gfrmMainForm.mnuRecentFile(0), EventArgs.Empty)
+        File.Delete(FileName)
+        Return gfrmCurrentfrmMain
+    End Function
+
     ''' <summary>A new analysis of the test scans, fitted by the Fit button on the fit page.</summary>
     Friend Function FittedAnalysis() As frmWBMain
         Dim frm As frmWBMain = NewAnalysis(4)
