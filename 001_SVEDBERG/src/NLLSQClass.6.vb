@@ -618,9 +618,10 @@ bandsError:
 		
 		ResidualHistogramScale = rMax
 		
-		' Starting from 200 bins, the loop shrinks the count by a factor of 1.5 or doubles it
-		' until the tallest bar holds 400 to 1200 residuals. For example, 200 becomes 132, then
-		' 88: the count stays even, as the mirrored expected counts below need.
+		' Starting from 200 bins, the loop shrinks the count by a factor of 1.5 (down to 10 bins,
+		' the least count) or doubles it until the tallest bar holds 400 to 1200 residuals. For
+		' example, 200 becomes 132, then 88: the count stays even, as the mirrored expected
+		' counts below need.
 		Do 
 			
 			ReDim ResidualFrequencies(MaxFreq - 1)
@@ -650,7 +651,7 @@ bandsError:
 				If ResidualFrequencies(i) > MaxBar Then MaxBar = ResidualFrequencies(i)
 			Next 
 			
-			If MaxBar < 400 Then
+			If MaxBar < 400 AndAlso MaxFreq > 10 Then
 				MaxFreq = 2 * (MaxFreq \ 3)
 			ElseIf MaxBar > 1200 Then 
 				MaxFreq = 2 * MaxFreq

@@ -102,6 +102,7 @@ Public Class ScanClass
 				SetPoints(k - 1) = SetPoints(k)
 				RPM(k - 1) = RPM(k)
 				ElapsedTime(k - 1) = ElapsedTime(k)
+				Temperature(k - 1) = Temperature(k)
 				Wavelength(k - 1) = Wavelength(k)
 				ForceIntegral(k - 1) = ForceIntegral(k)
 				Comment(k - 1) = Comment(k)

@@ -24,7 +24,7 @@ Partial Module Whole_boundary
                         Exit For
                     End If
                 Next j
-                For j = .Data.Scans.DespikedPoints(i) - 1 To .Data.Scans.SetEndsLeft(i) Step -1
+                For j = .Data.Scans.DespikedPoints(i) - 1 To .Data.Scans.SetEndsLeft(iset) Step -1
                     If .Data.Scans.DespikedX(j, i) <= .FitRMax Then
                         .Data.Scans.SetEndsRight(iset) = CShort(j)
                         Exit For
@@ -35,7 +35,7 @@ Partial Module Whole_boundary
                 If Not (.Data.Scans.SetEndsRight(iset) > .Data.Scans.SetEndsLeft(iset)) Then .Data.Scans.SetEndsRight(iset) = CShort(.Data.Scans.SetEndsLeft(iset) + 1)
                 ' This keeps the right end inside the despiked data. If the left end is the last
                 ' point, this clamp overrides the step above.
-                If .Data.Scans.SetEndsRight(iset) > .Data.Scans.DespikedPoints(iset) - 1 Then .Data.Scans.SetEndsRight(iset) = CShort(.Data.Scans.DespikedPoints(iset) - 1)
+                If .Data.Scans.SetEndsRight(iset) > .Data.Scans.DespikedPoints(i) - 1 Then .Data.Scans.SetEndsRight(iset) = CShort(.Data.Scans.DespikedPoints(i) - 1)
             Next i
             .Data.OneRange = True
         End With

@@ -229,12 +229,12 @@ Partial Module Whole_boundary
 
                             ' With TIN on, a set's RIN is the mean of what is left after the model
                             ' (ZSave) and the TIN of each point's grid bin are removed. Without
-                            ' TIN it is the mean of Y - YFit.
+                            ' TIN it is the mean of Y - ZSave.
                             If .DoTIN Then
                                 'Version 5.11.5
                                 Sum += (.Y(I, J) - .ZSave(I, J) - .TIN(.TINIndex(I, J), 1))
                             Else
-                                Sum += (.Y(I, J) - .YFit(I, J))
+                                Sum += (.Y(I, J) - .ZSave(I, J))
                             End If
 
                         Next I

@@ -406,20 +406,20 @@ Partial Friend Class frmWBMain
             ' Values beyond ±1e38 are refused, which keeps them under the Single maximum of about
             ' 3.4e38.
             If sngTempValue > 1.0E+38 Or sngTempValue < -1.0E+38 Then
-                MsgBox("The value you input for " & Fit.ParmLabels(Index) & " is outside the range for single precision values.  Try again.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, TheProgram & " - Parameter Out of Bounds")
+                MsgBox("The value you input for " & Fit.ParmLabels(intParmIndex) & " is outside the range for single precision values.  Try again.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, TheProgram & " - Parameter Out of Bounds")
                 GoTo Error_Value
             Else
                 If sngTempValue < (Fit.ParmBounds(intParmIndex, 0)) Then
                     ' DefaultButton2 makes No the default answer. On No, the box is reset to the
                     ' bound and focus is returned.
                     If MsgBox("The value of " & Fit.ParmLabels(intParmIndex) & " is below the current lower bound of " & Format(Fit.ParmBounds(intParmIndex, 0), Fit.ParmFormats(intParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
-                        txtParmGuess(intParmIndex).Text = Format(Fit.ParmBounds(intParmIndex, 0), strFormat)
+                        txtParmGuess(Index).Text = Format(Fit.ParmBounds(intParmIndex, 0), strFormat)
                         GoTo Error_Value
                     End If
                 End If
                 If sngTempValue > (Fit.ParmBounds(intParmIndex, 1)) Then
                     If MsgBox("The value of " & Fit.ParmLabels(intParmIndex) & " is above the current upper bound of " & Format(Fit.ParmBounds(intParmIndex, 1), Fit.ParmFormats(intParmIndex)) & ".  Do you want to use the new value anyway?", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, TheProgram & " - Parameter Out of Bounds") = MsgBoxResult.No Then
-                        txtParmGuess(intParmIndex).Text = Format(Fit.ParmBounds(intParmIndex, 1), strFormat)
+                        txtParmGuess(Index).Text = Format(Fit.ParmBounds(intParmIndex, 1), strFormat)
                         GoTo Error_Value
                     End If
                 End If

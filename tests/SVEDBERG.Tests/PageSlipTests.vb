@@ -7,6 +7,7 @@ Public Class PageSlipTests
     Public Sub DeletingTheSecondToLastScanShiftsTheLastScanDown()
         Dim frm As frmWBMain = NewAnalysis()
         With gfitCurrentFit.Data.Scans
+            .Temperature(1) = 20.5! : .Temperature(2) = 20.6!      ' as scans whose temperature lines differ
             Dim LastName As String = .ScanList(2), LastTime As Single = .ElapsedTime(2), LastY As Single = .RawY(50, 2)
             frm.cmdRemoveScans.Enabled = True      ' as the load button leaves it
             frm.lstFileList.SetSelected(1, True)
@@ -15,12 +16,17 @@ Public Class PageSlipTests
             Assert.Equal(LastName, .ScanList(1))
             Assert.Equal(LastTime, .ElapsedTime(1))
             Assert.Equal(LastY, .RawY(50, 1))
+            Assert.Equal(20.6!, .Temperature(1))
         End With
     End Sub
 
     <Fact>
     Public Sub LimitingTheBuildupKeepsEveryScansPoints()
         Dim frm As frmWBMain = NewAnalysis(1)
+        ' With the 2nd scan unticked, a scan's used position and its number differ.
+        frm.cmdBack.PerformClick()
+        frm.lstFileList.SetItemChecked(1, False)
+        frm.cmdNext.PerformClick()
         Dim Answer = AnsweringYes()
         frm.chkLimitBuildup.Checked = True
         frm.cmdNext.PerformClick()
@@ -29,6 +35,7 @@ Public Class PageSlipTests
             For j As Integer = 1 To .NSets - 1
                 Assert.Equal(.SetCounts(0), .SetCounts(j))
             Next
+            Assert.Equal(2, .NSets)
             Assert.True(.SetCounts(0) > 2)
         End With
     End Sub
@@ -56,6 +63,16 @@ Public Class PageSlipTests
         Next
     End Sub
 
+    ''' <summary>A fit of under 800 residuals (the test scans) is drawn in the least count of bins, 10.</summary>
+    <Fact>
+    Public Sub ResidualHistogramOfASmallFitIsDrawn()
+        Dim frm As frmWBMain = FittedAnalysis()
+        Dim Answer = AnsweringYes()
+        frm.cmbGraphList.SelectedIndex = 4
+        Answer.Dispose()
+        Assert.Equal(10, frm.Fit.ExpectedResidualFrequencies.Length)
+    End Sub
+
     <Fact>
     Public Sub ATypedMeniscusGuessIsUsed()
         Dim frm As frmWBMain = NewAnalysis(3)
@@ -79,8 +96,13 @@ Public Class PageSlipTests
         frm.cmdNext.PerformClick()
         frm.cmdFit.PerformClick()
         Answer.Dispose()
-        Assert.True(gfitCurrentFit.DoRIN)
-        Assert.True(gfitCurrentFit.FitCompleted)
+        With gfitCurrentFit
+            Assert.True(.DoRIN)
+            Assert.True(.FitCompleted)
+            ' The fitted curves lie on the data: the scans' noise is 0.002 and their offset 0.
+            Assert.InRange(.RMS, 0!, 0.003!)
+            Assert.All(.RIN, Sub(r) Assert.InRange(r, -0.003!, 0.003!))
+        End With
     End Sub
 
     <Fact>
