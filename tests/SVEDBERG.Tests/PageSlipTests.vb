@@ -99,7 +99,7 @@ Public Class PageSlipTests
         With gfitCurrentFit
             Assert.True(.DoRIN)
             Assert.True(.FitCompleted)
-            ' The fitted curves lie on the data: the scans' noise is 0.002 and their offset 0.
+            ' The fitted curves lie on the data: a plain fit of these scans leaves an RMS of 0.0016, and their offset is 0.
             Assert.InRange(.RMS, 0!, 0.003!)
             Assert.All(.RIN, Sub(r) Assert.InRange(r, -0.003!, 0.003!))
         End With
