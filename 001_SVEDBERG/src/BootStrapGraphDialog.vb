@@ -162,7 +162,6 @@ Public Class BootStrapGraphDialog
             Pesgo1.PeAnnotation.Line.YAxis(0) = gfit.MonteNoise
         End If
 
-        Pesgo1.PeAnnotation.Line.YAxis(0) = TotalSum / nValues
         Pesgo1.PeAnnotation.Line.YAxisColor(0) = Color.Red
         Pesgo1.PeAnnotation.Line.YAxisType(0) = LineAnnotationType.ThinSolid
         Pesgo1.PeAnnotation.Show = True
@@ -337,10 +336,10 @@ Public Class BootStrapGraphDialog
         Dim tmp As Integer
 
         If Me.optHistogram.Checked Then
-            ' Val of non-numeric text gives 0, so blank or cancelled input beeps. Only counts of
-            ' 11 or more are used; an even count is accepted as typed.
+            ' Val of non-numeric text gives 0, so blank or cancelled input beeps. Only counts from
+            ' 11 up to the number of rounds are used; an even count is accepted as typed.
             tmp = CInt(Val(InputBox("Input the desired total number of bins in the histogram (this should be an odd number, minimum 11).", "Histogram options", Format(CurrentBars, "")))) ' Get new # of bars
-            If (tmp > 10) Then
+            If (tmp > 10 And tmp <= Pesgo1.PeData.Points - 2) Then
                 Me.DoHistogram(tmp)
             Else
                 Beep()
@@ -508,7 +507,7 @@ Public Class BootStrapGraphDialog
             Pesgo1.PeData.Y(0, i + 1) = CSng((100 * Sums(i)) / nRounds)
         Next i
 
-        For i = Bars To nRounds + 1
+        For i = Bars + 1 To nRounds + 1
             Pesgo1.PeData.X(0, i) = -3.4E+38F
             Pesgo1.PeData.Y(0, i) = -3.4E+38F
         Next i
@@ -606,10 +605,10 @@ Public Class BootStrapGraphDialog
                 ' In the histogram the cursor follows the cumulative subset, so the readout gives
                 ' a value and its cumulative percent.
                 Pesgo1.PeUserInterface.Cursor.Subset = 1 'highlight cumulative data subset
-                Pesgo1.PeUserInterface.Cursor.Point = CInt(Whole_boundary.gfitCurrentFit.BootstrapRounds / 2)
+                Pesgo1.PeUserInterface.Cursor.Point = CInt((Pesgo1.PeData.Points - 2) / 2)
             Else
                 Pesgo1.PeUserInterface.Cursor.Subset = 0 'highlight first data subset 
-                Pesgo1.PeUserInterface.Cursor.Point = CInt(Whole_boundary.gfitCurrentFit.BootstrapRounds / 2)
+                Pesgo1.PeUserInterface.Cursor.Point = CInt(Pesgo1.PeData.Points / 2)
             End If
             Pesgo1.Focus() 'allow graph control to get key inputs
         Else 'turn off data readout
