@@ -21,6 +21,9 @@ Partial Friend Class ConstraintForm
         End Set
     End Property
 
+    ' True once Cancel has restored the saved constraints, so Closed leaves them as they are.
+    Private m_CancelPressed As Boolean
+
 	Private Sub  CancelButton_Renamed_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CancelButton_Renamed.Click
 		Dim i As Short
 		
@@ -31,6 +34,7 @@ Partial Friend Class ConstraintForm
         Next i
 		gfitCurrentFit.NumSConstraints = OldNumSConstraints
 		gfitCurrentFit.NumMConstraints = OldNumMConstraints
+		m_CancelPressed = True
 		Me.Close()
 		
 	End Sub
@@ -226,12 +230,15 @@ Partial Friend Class ConstraintForm
         ' Handlers return early while SettingButtons is True. It is cleared only after the saved
         ' links are shown.
         SettingButtons = False
+        m_CancelPressed = False
 	End Sub
 	
 	Private Sub  ConstraintForm_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Closed
 
         Dim i As Short
 		
+        If m_CancelPressed Then Exit Sub
+
         ' Store contents of constraints
         gfitCurrentFit.DoConstraints = gfitCurrentFit.DoConstraints And Not 1 'remove the bit
         gfitCurrentFit.NumSConstraints = 0 'reset
@@ -430,8 +437,8 @@ Partial Friend Class ConstraintForm
                 If Index < 5 Then
                     If MWRatioInput(Index + 1).Enabled = True Then
                         MWRatioInput(Index + 1).Focus()
-                    ElseIf LinkToFrame(Index + 1).Enabled = True Then
-                        OptLinkTo(6 * (Index + 1)).Focus()
+                    ElseIf MLinkToFrame(Index + 1).Enabled = True Then
+                        MoptLinkTo(6 * (Index + 1)).Focus()
                     Else
                         OkButton.Focus()
                     End If
