@@ -58,7 +58,7 @@ Public Class F_stat_calc_form
 
             mblnSettingButtons = True
             ' NumericUpDown throws ArgumentOutOfRangeException outside 1 to 9,999,999.
-            spnFirstDegrees.Value = gfitCurrentFit.NPts
+            spnFirstDegrees.Value = gfitCurrentFit.NPts - gfitCurrentFit.GetNDF()
             spnSecondDegrees.Value = gfitCurrentFit.GetNDF
             mblnSettingButtons = False
         Else
