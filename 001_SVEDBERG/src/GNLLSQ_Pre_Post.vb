@@ -239,15 +239,15 @@ Module GNLLSQ_Pre_Post
             ' Ssq0 is the parabola's value at its vertex, SSQPrevious − w²/(4·derivative). For the
             ' example that is 10 − 1.0125 = 8.9875, just below SsqLow 9.
             Ssq0 = fit.SSQPrevious - 0.25 * w * w / derivative
-            If Ssq0 < SsqLow And Math.Abs(0.001) <= alphalow And Math.Abs(0.001) > 0.0001 Then
+            If Ssq0 < SsqLow And Math.Abs(dum) <= alphalow And Math.Abs(dum) > 0.0001 Then
                 alphalow = fit.Alpha
-                fit.Alpha = 0.001
+                fit.Alpha = dum
                 ' Here parabolic extrapolation predicts a smaller SSQ at lower
                 ' lower end of increment - so try it - INCREMENT MAY BE REJECTED LATER
                 ' IF SSQ2 GT SSQ0
                 ' Good for escaping from trenches
 
-                If 0.001 > alphalow Then
+                If dum > alphalow Then
                     AddIncrement(frm)
                     If fit.ParameterUnbounded Then fit.Alpha = alphalow
                 End If
@@ -1002,7 +1002,7 @@ confidenceexit2:
                         End If
 
                         If j > 0 Or i > 0 Then
-                            barometer = 100 * (2 * j + i) / (4.0F * fit.NParms)
+                            barometer = 100 * (2 * j + i) / (2.0F * fit.NParms)
                             frmwait.ProgressBar1.Value = CInt(barometer)
                             brop &= "; total time remaining ~"
                             Elapsed = Now - StartTime
@@ -1387,9 +1387,9 @@ confidenceexit:
                 A *= 0.9
                 B *= 1.1
                 FA = FDifference2(A, RangeGuess, ParmIndex, DesiredF, ssqmin, BestParm, frm)
-                If gfitCurrentFit.WasAborted Then Exit Sub
+                If gfitCurrentFit.WasAborted Then GoTo search1x
                 FB = FDifference2(B, RangeGuess, ParmIndex, DesiredF, ssqmin, BestParm, frm)
-                If gfitCurrentFit.WasAborted Then Exit Sub
+                If gfitCurrentFit.WasAborted Then GoTo search1x
             Else
                 ' If F(B) > 0, B becomes A and B is expanded,
                 ' otherwise contraction is done on A; both are kept within the parameter bounds
@@ -1784,6 +1784,7 @@ conferr:
             .ConfidenceIntervalsComputed = False
             ReDim .ConfidenceIntervals(0 To 0, 0 To 0)
             .Copy(BestGuess)
+            StartStatus = .ShowIterations
             ReDim Vec(0)
             ReDim ResidArray(0, 0)
             ReDim SimulationYs(0)
@@ -1810,6 +1811,7 @@ conferr:
 
             For ii = 0 To Rounds - 1
                 If .WasAborted Then
+                    BestGuess.Copy(frm.Fit)
                     Exit Sub
                 End If
                 ' Write to wait screen
@@ -1842,7 +1844,7 @@ conferr:
                     For i = 0 To .NPts - 1
                         Do
                             j = CInt(.NPts * Rnd())
-                        Loop Until j < .NPts - 1
+                        Loop Until j < .NPts
                         SimulationYs(i) = Vec(j)
                     Next
                     count = 0
@@ -1901,7 +1903,7 @@ conferr:
                 .ShowIterations = 0
                 PerformFit(frm)
 
-                If .Iterations > .MaxIterations Then
+                If .Iterations >= .MaxIterations Then
                     ' AutoFitWarning is Static. One failed round is repeated through ii −= 1, and
                     ' a second failure in a row aborts and restores the fit. The flag survives
                     ' between calls and clears only after a successful round.
@@ -2082,6 +2084,7 @@ BootstrapResErr:
 
             .CalcResiduals(False)
             .Copy(BestGuess)
+            StartStatus = .ShowIterations
 
             Dim ParmArray(0 To .NParms - 1, 0 To Rounds - 1) As Single
             ReDim .RMSArray(0 To Rounds - 1)
@@ -2477,6 +2480,7 @@ BootstrapScanErr:
             ' Despike runs at most once, before BestGuess is taken.
             If gscnCurrentScans.DidDespike = False Then gscnCurrentScans.Despike()
             .Copy(BestGuess)
+            StartStatus = .ShowIterations
 
             Dim ParmArray(0 To .NParms - 1, 0 To Rounds - 1) As Single
             ReDim .RMSArray(0 To Rounds - 1)
