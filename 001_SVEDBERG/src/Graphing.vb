@@ -334,7 +334,7 @@ Module Graphing
                 .PeAnnotation.Line.XAxis(gintMarkerDragged - 1) = dblXMin 'updating stored X var
             Else 'horizontal marker
                 lblPrompt.Text = "dragging marker, Y = " & Format$(dblYMin)
-                .PeAnnotation.Line.XAxis(gintMarkerDragged - 1) = dblYMin 'updating stored Y var
+                .PeAnnotation.Line.YAxis(0) = dblYMin 'updating stored Y var
                 If .PeGrid.Zoom.Mode = True Then
                     dblXMin = .PeGrid.Zoom.MinX : dblYMin = .PeGrid.Zoom.MinY
                 Else
@@ -599,6 +599,7 @@ Module Graphing
                 If System.Math.Abs(.PeGrid.Zoom.MinY) > dblAbs Then dblAbs = System.Math.Abs(.PeGrid.Zoom.MinY)
                 If .PeGrid.Configure.YAxisScaleControl = ScaleControl.FixedWholeNumbers Then
                     lngBase = CShort(.PeGrid.Zoom.MinY + 0.499999) 'set smallest tick as whole number
+                    lngYOrder = lngBase
                 Else
                     dblNum = .PeGrid.Zoom.MaxY - .PeGrid.Zoom.MinY 'range in data
                     ' Worked example for a zoom from 1.23 to 4.56: log10(4.56) is about 0.66, so
