@@ -37,9 +37,9 @@ Module LogBase10
 
         Try
             decade = CSng(10 ^ (Int(LOG10(Math.Abs(x))) - Places + 1))
-            ' CShort rounds to nearest; beyond 32767 either way, as with Places 5 and x = 50000,
-            ' it throws and y keeps x.
-            Digits = CShort(x / decade)
+            ' Int rounds toward negative infinity; beyond 32767 either way, as with Places 5 and x = 50000,
+            ' CShort throws and y keeps x.
+            Digits = CShort(Int(x / decade))
             y = Digits * decade
 
         Catch ex As Exception
