@@ -104,9 +104,9 @@ Partial Public Class NLLSQClass
                     If Value < MinX Then MinX = Value
                     If Value > MaxX Then MaxX = Value
                 Next
-                MinX = MinX * XScaleFactor
+                MinX = MinX * YScaleFactor
                 If MinX < MinimX Then MinimX = MinX
-                MaxX = XScaleFactor * MaxX
+                MaxX = YScaleFactor * MaxX
                 If MaxX > MaximX Then MaximX = MaxX
             Next
         End If
@@ -297,7 +297,7 @@ Partial Public Class NLLSQClass
                 If GraphOptions.ColorsVaried Then
                     ' Rainbow hues run from 280 for the first subset down to 0 for the last. For
                     ' example, 5 subsets give 280, 210, 140, 70 and 0.
-                    If gfitCurrentFit.GraphOptions.UseRainbowColors Then Pesgo1.PePlot.SubsetColors(i) = ConvertColors.ColorFromAhsb(255, ((nsets1 - 1) - i) * 280 / (nsets1 - 1), 1, 0.5) Else Pesgo1.PePlot.SubsetColors(i) = System.Drawing.ColorTranslator.FromOle(DefaultScrColors((i + 1) Mod 14))
+                    If gfitCurrentFit.GraphOptions.UseRainbowColors Then Pesgo1.PePlot.SubsetColors(i) = ConvertColors.ColorFromAhsb(255, ((nsets1 - 1) - i) * 280 / Max(nsets1 - 1, 1), 1, 0.5) Else Pesgo1.PePlot.SubsetColors(i) = System.Drawing.ColorTranslator.FromOle(DefaultScrColors((i + 1) Mod 14))
                 Else
                     Pesgo1.PePlot.SubsetColors(i) = System.Drawing.Color.Black
                 End If
@@ -367,7 +367,7 @@ Partial Public Class NLLSQClass
 
         If GraphOptions.SpreadResiduals = False And GraphOptions.ResidualsBitmapped = False Then
             AutoscaleYAxis(Pesgo1)
-        ElseIf GraphOptions.SpreadResiduals = True Then
+        ElseIf GraphOptions.SpreadResiduals = True And GraphOptions.ResidualsBitmapped = False Then
             If nsets1 > 30 Then
                 ' Above 30 traces the grid spacing grows by whole multiples; for example, 45
                 ' traces double it. The traces keep the offsets they were already given.
@@ -440,8 +440,8 @@ Partial Public Class NLLSQClass
                 If Value < MinX Then MinX = Value
                 If Value > MaxX Then MaxX = Value
             Next
-            MinX = MinX * XScaleFactor
-            MaxX = XScaleFactor * MaxX
+            MinX = MinX * YScaleFactor
+            MaxX = YScaleFactor * MaxX
         End If
 
         ' log scale for the x-axis
