@@ -30,17 +30,17 @@ Partial Public Class NLLSQClass
             Dim s As String
             s = My.Settings.LastDataDirectory
             Err.Clear()
-            ' If Dir raises on a bad path, Resume Next carries on into this block, so Err.Number
-            ' decides between the saved directory and the fallback.
-            If Len(s) > 0 And Dir(s, vbDirectory) <> "" Then
-                If Err.Number = 0 Then
-                    gfrmMainForm.dlgFileOpen.InitialDirectory = s
+            ' If Dir raises on a bad path, Resume Next carries on past the test, so Err.Number
+            ' and the test decide between the saved directory and the fallback.
+            Dim sFound As Boolean
+            sFound = Len(s) > 0 AndAlso Dir(s, vbDirectory) <> ""
+            If Err.Number = 0 And sFound Then
+                gfrmMainForm.dlgFileOpen.InitialDirectory = s
+            Else
+                If SaveToDir <> "" Then
+                    gfrmMainForm.dlgFileOpen.InitialDirectory = SaveToDir
                 Else
-                    If SaveToDir <> "" Then
-                        gfrmMainForm.dlgFileOpen.InitialDirectory = SaveToDir
-                    Else
-                        gfrmMainForm.dlgFileOpen.InitialDirectory = DataFromDirectory
-                    End If
+                    gfrmMainForm.dlgFileOpen.InitialDirectory = DataFromDirectory
                 End If
             End If
         Else
@@ -107,11 +107,14 @@ Partial Public Class NLLSQClass
         Dim DiffWidth As Single
         Dim g As Graphics
         g = cntrl.CreateGraphics
-        SIZE1 = g.MeasureString(T, cntrl.Font)
+        Dim sf As New StringFormat
+        sf.FormatFlags = StringFormatFlags.MeasureTrailingSpaces
+        SIZE1 = g.MeasureString(T, cntrl.Font, New PointF(0, 0), sf)
         Do Until desiredlength - SIZE1.Width <= 0  'diffwidth
             T = T & Tab
-            SIZE1 = g.MeasureString(T, cntrl.Font)
+            SIZE1 = g.MeasureString(T, cntrl.Font, New PointF(0, 0), sf)
         Loop
+        sf.Dispose()
         g.Dispose()
     End Sub
 
@@ -124,6 +127,7 @@ Partial Public Class NLLSQClass
         ' Reallocated each call, so points past a set's count stay 0.
         ReDim Resid(MaxCount - 1, NSets - 1)
         If flag Then SSQ = 0
+        If flag Then SSQUnWeighted = 0
         Dim i As Integer
         For j As Integer = 0 To NSets - 1
             For i = 0 To SetCounts(j) - 1
