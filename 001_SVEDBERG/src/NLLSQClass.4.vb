@@ -406,15 +406,15 @@ Partial Public Class NLLSQClass
                 End If
                 Pesgo1.PeLegend.Location = LegendLocation.Right
 
-                For j = 0 To NSets - 1
-                    i = NewJs - NSets + j
+                For j = 0 To NSets - 1 Step NewN
+                    i = NewJs - NumJs + j \ NewN
                     rSubset = i * MaxCountToGraph
                     Pesgo1.PePlot.Methods(i) = SGraphPlottingMethods.ContourColors
                     For k = 0 To SetCounts(j) - 1
                         NewX(k + rSubset) = XScaleFactor * gfitCurrentFit.X(k, j)
-                        ' Each set is one row of the colour map at Y = -(set+1). The Y range
+                        ' Each shown set is one row of the colour map at Y = -(row+1). The Y range
                         ' -NumJs..-1 and the inverted axis put the first set at the top.
-                        NewY(k + rSubset) = -(j + 1)
+                        NewY(k + rSubset) = -(j \ NewN + 1)
                         dummy = Resid(k, j)
                         ' Residuals are clamped to just inside the fixed ±0.048 Z range so that
                         ' they fall on the end colours. Example: 0.1 becomes 0.0479.
@@ -428,7 +428,7 @@ Partial Public Class NLLSQClass
                             ' Padding points repeat the last real X with a zero residual instead
                             ' of the skip value. This needs at least one point in the set.
                             NewX(k + rSubset) = NewX(SetCounts(j) - 1 + rSubset)
-                            NewY(k + rSubset) = -(j + 1)
+                            NewY(k + rSubset) = -(j \ NewN + 1)
                             residuals(k + rSubset) = 0
                         Next k
                     End If
