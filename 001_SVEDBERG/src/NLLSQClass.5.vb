@@ -172,7 +172,7 @@ Partial Public Class NLLSQClass
                 ' if X is at some dummy value, then the data set is done
                 If X(j, iset) = -3.4E+38 Then
                     y1(j) = -3.4E+38
-                    y1(j + itmp) = -3.4E+38
+                    y1(j + nPoints) = -3.4E+38
                 Else
                     x1(j) = X(j, iset) * Me.XScaleFactor
                     x1(j + nPoints) = X(j, iset) * Me.XScaleFactor
