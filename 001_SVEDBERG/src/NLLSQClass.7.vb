@@ -122,6 +122,7 @@ Partial Public Class NLLSQClass
             ' stored as 10. The field keeps this value, so later calls and ResidualPlot3D reuse it
             ' until it is set back to 0.
             BitMapResidualScale = CInt(8 * fres)
+            If BitMapResidualScale = 0 Then BitMapResidualScale = 8 * fres
          Else
             'default scale for absorbance fits
             BitMapResidualScale = BitMapResidualFullScale
