@@ -194,7 +194,7 @@ Module NUMINPUT
                 '   KeyPress event disables this keypress 
                 '   if comma or period already in same number
 
-                If InStr(mt, ".") <> 0 Then
+                If InStr(mt, Chr(DecimalMarker)) <> 0 Then
                     key = 0
                 Else
                     ' KeyPress event disables forbidden key if E precedes cursorlength
@@ -333,7 +333,7 @@ Module NUMINPUT
                 '   KeyPress event disables this keypress 
                 '   if comma or period already in same number
 
-                If InStr(mt, ".") <> 0 Then
+                If InStr(mt, Chr(DecimalMarker)) <> 0 Then
                     key = 0
                 Else
                     ' KeyPress event disables forbidden key if E precedes cursorlength
@@ -400,6 +400,7 @@ Module NUMINPUT
 
         PastFirst = True
 
+        If tb.SelectionLength > 0 Then ln = tb.SelectionLength Else ln = tb.SelectionStart
 
         Select Case key
 
@@ -548,37 +549,31 @@ hell:
                                                     ' The new size is the deepest control's font size
                                                     ' times 120 / Font_DPI: at 96 DPI, 8 pt becomes 10
                                                     ' pt.
-                                                    C.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
-                                                    f.Dispose()
+                                                    C6.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
                                                 Next
                                             Else
                                                 f = C5.Font
-                                                C.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
-                                                f.Dispose()
+                                                C5.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
                                             End If
                                         Next
                                     Else
                                         f = C4.Font
-                                        C.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
-                                        f.Dispose()
+                                        C4.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
                                     End If
                                 Next
                             Else
                                 f = C3.Font
-                                C.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
-                                f.Dispose()
+                                C3.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
                             End If
                         Next
                     Else
                         f = C2.Font
-                        C.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
-                        f.Dispose()
+                        C2.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
                     End If
                 Next
             Else
                 f = C.Font
                 C.Font = New System.Drawing.Font(f.FontFamily, f.Size * 120 / Font_DPI, f.Style)
-                f.Dispose()
             End If
         Next
 
@@ -624,24 +619,28 @@ hell:
         Dim rp As New RegistryPermission(RegistryPermissionAccess.AllAccess, "HKEY_CURRENT_CONFIG")
 
         Dim rk As RegistryKey = Microsoft.Win32.Registry.CurrentConfig
-        rk = rk.OpenSubKey("Display")
+        Dim pk As RegistryKey = rk.OpenSubKey("Display")
+        rk = pk
 
         If Not rk Is Nothing Then
             rk = rk.OpenSubKey("Settings")
+            pk.Close()
         End If
 
         ' When Display\Settings is absent, DPI comes from Software\Fonts LogPixels instead.
         If rk Is Nothing Then
             rk = Microsoft.Win32.Registry.CurrentConfig
 
-            rk = rk.OpenSubKey("Software")
-            rk = rk.OpenSubKey("Fonts")
+            pk = rk.OpenSubKey("Software")
+            rk = pk.OpenSubKey("Fonts")
+            pk.Close()
 
             ' A missing value defaults to 96, which gives a scale factor of 1.25.
             Font_DPI = rk.GetValue("LogPixels", 96)
         Else
             Font_DPI = rk.GetValue("DPILogicalX", 96)
         End If
+        rk.Close()
 
     End Sub
 
