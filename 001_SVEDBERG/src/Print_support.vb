@@ -17,7 +17,7 @@ Module Print_support
     Friend gstrReportText As String = ""
     Friend gstrReportPrinter As String
     Friend gstrReportFooter As String
-    Friend gblnPrintFooter As Boolean
+    Friend gblnPrintFooter As Boolean = True
     Friend gstrPrinterFile As String
     Friend gmetaMetafile1 As System.Drawing.Imaging.Metafile
     Friend gmetaMetafile2 As System.Drawing.Imaging.Metafile
@@ -90,7 +90,6 @@ Module Print_support
 
         gintCurrentLine = 1
         gintCurrentChar = 1
-        gblnPrintFooter = True
 
         If Not MemStream Is Nothing Then MemStream.Dispose()
         MemStream = New MemoryStream()
@@ -163,7 +162,7 @@ Module Print_support
                 If (lintLinesPrinted > 0) Then
                     ChartPage = lintLinesPrinted + 2
                 End If
-                DrawGraphic1(ev, ChartPage / LinesPerPage)
+                DrawGraphic1(ev, CSng(ChartPage * LineHeight * 100 / (0.48 * gsngPrintHeight)))
                 lintLinesPrinted = CInt(lintLinesPrinted + 2 + (LinesPerPage / 2))
                 gblnGraphic1Printed = True
                 If gblnGraphic2Printed Then
@@ -311,7 +310,7 @@ Module Print_support
         LeftMargin = CInt((gdocMyPrintDocument.PrinterSettings.DefaultPageSettings.Margins.Left / 100) * grx.DpiX)
         RightMargin = CInt((gdocMyPrintDocument.PrinterSettings.DefaultPageSettings.Margins.Right / 100) * grx.DpiX)
         TopMargin = CInt((gdocMyPrintDocument.PrinterSettings.DefaultPageSettings.Margins.Top / 100) * grx.DpiY)
-        BottomMargin = CInt((gdocMyPrintDocument.PrinterSettings.DefaultPageSettings.Margins.Bottom / 100) * grx.DpiX)
+        BottomMargin = CInt((gdocMyPrintDocument.PrinterSettings.DefaultPageSettings.Margins.Bottom / 100) * grx.DpiY)
 
         'Must restore the hDC when done drawing.
         ' You can not save it or re-use it at a later time.
