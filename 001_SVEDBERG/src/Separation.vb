@@ -22,7 +22,7 @@ Module FDISTRIB
         Dim qab As Single
         Dim qap As Single
         Dim qam As Single
-        Dim eps As Single = 0.0000000001
+        Dim eps As Single = 0.0000003
 
         am = 1
         bm = 1
@@ -49,7 +49,7 @@ Module FDISTRIB
             az = app / bpp
             bz = 1
             m = m + 1
-        Loop Until (Math.Abs(az - aold) < eps * Math.Abs(az))
+        Loop Until (Math.Abs(az - aold) < eps * Math.Abs(az)) Or (m > 1000)
 
         BetaCF = az
     End Function
