@@ -133,6 +133,7 @@ Friend Class Splash
                     Dim test As String
                     test = Dir(My.Application.CommandLineArgs(0), FileAttribute.Normal)
                     If Err.Number = 0 And test <> "" Then
+                        On Error GoTo ERR_HANDLER
                         gfrmMainForm.Enabled = False
                         gfitCurrentFit.RestoreFit1(My.Application.CommandLineArgs(0), -1, chv)
                         If Not gfitCurrentFit.WasAborted Then gfrmCurrentfrmMain.RestoreHighestState()
