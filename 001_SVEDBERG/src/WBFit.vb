@@ -133,7 +133,7 @@ Public Class WBFit
         Public Exp As Double
     End Structure
     ''' <summary>
-    ''' Labels follow the three-per-species layout, then the meniscus and the next two. They are
+    ''' Labels follow the three-per-species layout, then the meniscus and the next three. They are
     ''' written to Whole_boundary.gfitCurrentFit, not necessarily to this instance.
     ''' </summary>
     Sub EstablishLabels()
@@ -166,8 +166,9 @@ Public Class WBFit
                 .ParmLabels(3 * n + 2) = .ParmLabels(3 * n + 2) & Format(n + 1, "0") & ")"
             Next
             .ParmLabels(3 * Whole_boundary.gfitCurrentFit.MaxSpecies) = "meniscus"
-            .ParmLabels(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 1) = "offset"
-            .ParmLabels(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 2) = "slope correction"
+            .ParmLabels(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 1) = "cell base"
+            .ParmLabels(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 2) = "offset"
+            .ParmLabels(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 3) = "slope correction"
             ReDim .ParmUnits(gnllsq_pre_post.TrueMaxParms - 1)
             For n = 0 To Whole_boundary.gfitCurrentFit.MaxSpecies - 1
                 If Whole_boundary.gscnCurrentScans.Interference Then
@@ -190,10 +191,11 @@ Public Class WBFit
                 End If
             Next
             .ParmUnits(3 * Whole_boundary.gfitCurrentFit.MaxSpecies) = "cm"
+            .ParmUnits(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 1) = "cm"
             ' The offset takes the concentration unit of species 1, so the loop above must run at
             ' least once.
-            .ParmUnits(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 1) = .ParmUnits(0)
-            .ParmUnits(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 2) = "%/cm"
+            .ParmUnits(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 2) = .ParmUnits(0)
+            .ParmUnits(3 * Whole_boundary.gfitCurrentFit.MaxSpecies + 3) = "%/cm"
         End With
     End Sub
 
@@ -252,7 +254,7 @@ Public Class WBFit
                 If .CorrectZero Then  ' Calculate zero correction (ie. deriv. wrt. base)
                     For n = 0 To .NumSpecies - 1
                         mParmS = 3 * n + 1
-                        ValuC = ValuP(n) * (1 + .Parms(20) * (.X(pt, iset) - 6.5))
+                        ValuC = ValuP(n) * (1 + .Parms(21) * (.X(pt, iset) - 6.5))
                         ValuE = .Parms(mParmS)
                         .Parms(mParmS) = 1.01 * .Parms(mParmS)
                         StoreVars(SaveSets(mParmS), n, SaveOmega)
@@ -260,7 +262,7 @@ Public Class WBFit
                             - CalcSpecies(.CurrentVal(n), Whole_boundary.gscnCurrentScans.DespikedX(0, Whole_boundary.gscnCurrentScans.SetMap(SaveOmega)), .Parms(18), .Parms(19), .FuncType)) / .Parms(mParmS)
                         If .Data.DeltaC Then
                             StoreVars(TempRefSet, n, SaveOmega + .NSets)
-                            .DerivCorrect(n, 0) -= ValuC * 100 * (CalcSpecies(TempRefSet, Whole_boundary.gscnCurrentScans.DespikedX(1, .Data.ReferenceMap(SaveOmega)), .Parms(18), .Parms(19), .FuncType) _
+                            .DerivCorrect(n, 0) -= ValuC * 100 * (CalcSpecies(TempRefSet, Whole_boundary.gscnCurrentScans.DespikedX(0, .Data.ReferenceMap(SaveOmega)), .Parms(18), .Parms(19), .FuncType) _
                                 - CalcSpecies(.ReferenceVal(n), Whole_boundary.gscnCurrentScans.DespikedX(0, .Data.ReferenceMap(SaveOmega)), .Parms(18), .Parms(19), .FuncType)) / .Parms(mParmS)
                         End If
                         .Parms(mParmS) = ValuE
@@ -283,7 +285,7 @@ Public Class WBFit
                 mParmC = 3 * n
                 mParmS = mParmC + 1
                 mParmM = mParmC + 2
-                ValuC = ValuP(n) * (1 + .Parms(20) * (.X(pt, iset) - 6.5))
+                ValuC = ValuP(n) * (1 + .Parms(21) * (.X(pt, iset) - 6.5))
                 If .ParmsFitted(mParmC) > -1 Then
                     ' Parms(3n) holds ln c, so d(c·f)/d(ln c) = c·f. That is the species signal
                     ' times its amplitude, including the slope factor.
@@ -292,7 +294,7 @@ Public Class WBFit
                         .DER(pt, iset, .ParmsFitted(mParmC)) -= .ReferenceSpecies(pt, iset, n) * ValuC
                     End If
                     If .FitFractions Then
-                        FractionDeriv = (1 + .Parms(20) * (.X(pt, iset) - 6.5))
+                        FractionDeriv = (1 + .Parms(21) * (.X(pt, iset) - 6.5))
                         ' Parms(0) is the log of the total, so every amplitude scales with it and
                         ' all species contribute. A fraction parameter n adds ValuP(n) to species
                         ' n and removes the same amount from species 0, which holds the remainder.
@@ -303,7 +305,7 @@ Public Class WBFit
                             Next
                         Else
                             .DER(pt, iset, .ParmsFitted(mParmC)) -= .Species(pt, iset, 0) * ValuP(n) * FractionDeriv
-                            If .Data.DeltaC Then .DER(pt, iset, .ParmsFitted(mParmC)) -= .ReferenceSpecies(pt, iset, 0) * ValuP(n) * FractionDeriv
+                            If .Data.DeltaC Then .DER(pt, iset, .ParmsFitted(mParmC)) += .ReferenceSpecies(pt, iset, 0) * ValuP(n) * FractionDeriv
                         End If
                     End If
                 End If
@@ -356,12 +358,12 @@ Public Class WBFit
                     .Parms(18) = ValuE
                 End If
                 For n = 0 To .NumSpecies - 1
-                    ValuC = Math.Exp(.Parms(3 * n))
+                    ValuC = ValuP(n) * (1 + .Parms(21) * (.X(pt, iset) - 6.5))
                     ' The meniscus step is a fixed 0.002 cm, so the difference is multiplied by
                     ' 1/0.002 = 500. The perturbed ValuSets were built at the shifted meniscus, so
                     ' they must also be evaluated at Parms(18) + 0.002.
                     Deriv0 += 500 * ValuC * (CalcSpecies(SaveSets(18 + n), .X(pt, iset), .Parms(18) + 0.002, .Parms(19), .FuncType) - .Species(pt, iset, n))
-                    If .Data.DeltaC Then Deriv0 += 500 * ValuC * (CalcSpecies(SaveRefSet(18 + n), .X(pt, iset), .Parms(18) + 0.002, .Parms(19), .FuncType) - .ReferenceSpecies(pt, iset, n))
+                    If .Data.DeltaC Then Deriv0 -= 500 * ValuC * (CalcSpecies(SaveRefSet(18 + n), .X(pt, iset), .Parms(18) + 0.002, .Parms(19), .FuncType) - .ReferenceSpecies(pt, iset, n))
                 Next
                 .DER(pt, iset, .ParmsFitted(18)) = Deriv0
             End If
@@ -379,10 +381,10 @@ Public Class WBFit
                 ' reuse.
                 Deriv0 = 0
                 For n = 0 To .NumSpecies - 1
-                    ValuC = Math.Exp(.Parms(3 * n))
+                    ValuC = ValuP(n) * (1 + .Parms(21) * (.X(pt, iset) - 6.5))
                     ' Parms(19) steps by 0.005, hence the factor 200.
                     Deriv0 += 200 * ValuC * (CalcSpecies(SaveSets(24 + n), .X(pt, iset), .Parms(18), .Parms(19) + 0.005, .FuncType) - .Species(pt, iset, n))
-                    If .Data.DeltaC Then Deriv0 += 200 * ValuC * (CalcSpecies(SaveRefSet(24 + n), .X(pt, iset), .Parms(18), .Parms(19) + 0.005, .FuncType) - .ReferenceSpecies(pt, iset, n))
+                    If .Data.DeltaC Then Deriv0 -= 200 * ValuC * (CalcSpecies(SaveRefSet(24 + n), .X(pt, iset), .Parms(18), .Parms(19) + 0.005, .FuncType) - .ReferenceSpecies(pt, iset, n))
                 Next
                 .DER(pt, iset, .ParmsFitted(19)) = Deriv0
             End If
@@ -641,7 +643,8 @@ Whole_boundary.gfitCurrentFit.Parms(3 * (Whole_boundary.gfitCurrentFit.MConstrai
         End With
         Exit Function
 FcnError:
-        Return Rnd()
+        Whole_boundary.gfitCurrentFit.WasAborted = True
+        Return 0
     End Function ' fcn
     ''' <summary>
     ''' Signal of one species per unit amplitude at radius R, where RMen is the meniscus and Base
@@ -859,7 +862,7 @@ FcnError:
                     FitShift = Data.Scans.FringeShift(Data.Scans.SetMap(SetScan))
                     If Data.Scans.DoMatch Then FitShift += Data.Scans.Offset(Data.Scans.SetMap(SetScan))
                     Data.Scans.InterpolateData(RadiusR, SetScan, TinDeltaZ)
-                    avz += TinDeltaZ - CalcSignal(RadiusR, SetScan)
+                    avz += TinDeltaZ - CalcSignal(RadiusR, SetScan) - FitShift
                     If CorrectZero Then avz += CalcSignal(Data.Scans.DespikedX(0, SetScan), SetScan)
                 Next SetScan
                 ExtendedTIN(I, 1) = avz / Data.Scans.UsedScans
@@ -889,6 +892,7 @@ CalcExtTinError:
             For ParmLoop = 0 To NumSpecies - 1
                 ValuE(ParmLoop) = Math.Exp(Parms(3 * ParmLoop))
             Next
+            If Species1Negative Then ValuE(0) = -ValuE(0)
         End If
         For PointLoop = 0 To NumSpecies - 1
             StoreVars(CurrentVal(PointLoop), PointLoop, index)
@@ -896,7 +900,7 @@ CalcExtTinError:
         Next
         ' The slope factor applies to the sample sum only, and the reference signal is subtracted
         ' unscaled.
-        CalcSignal *= (1 + Parms(20) * (R - 6.5))
+        CalcSignal *= (1 + Parms(21) * (R - 6.5))
         If Data.DeltaC Then
             For PointLoop = 0 To NumSpecies - 1
                 StoreVars(CurrentVal(PointLoop), PointLoop, index + NSets)
