@@ -97,7 +97,7 @@ Public Class WB_Data_class
                     ' SetMap holds the samples in 0 to NPairs-1, and each matching reference sits
                     ' NPairs places later.
                     Scans.SetMap(CType(ns + NPairs, Short)) = sm(ReferenceMap(ns))
-                    ScanLabels(ns) = ScanLabels(ns) & " - " & ScanLabels(CType(ns + (NPairs \ DeltaCSections), Short))
+                    ScanLabels(ns) = ScanLabels(DespikedMap(ns)) & " - " & ScanLabels(ReferenceMap(ns))
                     ns = ns + 1
                 Next
             Next
@@ -111,7 +111,7 @@ Public Class WB_Data_class
                     DespikedMap(ns) = ds2
                     ReferenceMap(ns) = CType(ds2 + i, Short)
                     Scans.SetMap(CType(ns + NPairs, Short)) = sm(ReferenceMap(ns))
-                    ScanLabels(ns) = ScanLabels(ns) & " - " & ScanLabels(CType(ns + i, Short))
+                    ScanLabels(ns) = ScanLabels(ds2) & " - " & ScanLabels(ReferenceMap(ns))
                     ns = ns + 1
                 Next
             End If
@@ -119,6 +119,7 @@ Public Class WB_Data_class
             ReDim Preserve ScanLabels(NPairs - 1)
             Call FindDirectoryRoot(ScanLabels, Scans.DataFromRoot)
         Else
+            If ns > 0 Then ReDim Preserve ScanLabels(ns - 1)
             Call FindDirectoryRoot(ScanLabels, Scans.DataFromRoot)
         End If
     End Sub
@@ -170,7 +171,7 @@ Public Class WB_Data_class
 
         ' bn and bo keep the last search index and x between calls, so ascending x values resume
         ' the search where it stopped, and a smaller x restarts it at 0. BaseX must be ascending.
-        If xval < bo Then
+        If xval < bo OrElse bn >= BasePoints OrElse (bn > 0 AndAlso BaseX(bn - 1) >= xval) Then
             bn = 0
         End If
         For i = bn To BasePoints - 1
@@ -210,6 +211,8 @@ Public Class WB_Data_class
 
         If Dir(FullFileName) = "" Then
             MsgBox("File " & FullFileName & " does not exist", MsgBoxStyle.Exclamation, TheProgram)
+            Cursor.Current = Cursors.Default
+            success = False
             Exit Sub
         End If
         ng = FreeFile()
@@ -271,6 +274,10 @@ Public Class WB_Data_class
 
             ' A negative reference marks a despiked point, which is skipped.
             If yref >= 0 Then
+                If gn >= GNLLSQ_Pre_Post.MaxPtsPerSet Then
+                    MsgBox("The number of data points per scan exceeds the present limit.  This is probably the result of restoring a fit from an older program version where the maximum was smaller (current default is 2048 to handle interference scans).  Try exiting and restarting the program.  If this does not work, increase the MaxPtsPerSet value in the " & TheProgramExeName & ".ini file, and then try again.", MsgBoxStyle.Exclamation, TheProgram)
+                    GoTo TidyUp
+                End If
                 BaseX(gn) = xc
                 If IsIntensity Then
                     If IntensityCode = 0 Then
@@ -285,7 +292,7 @@ Public Class WB_Data_class
                         Else : BaseY(gn) = 4
                         End If
                     Else
-                        If yref > 0 Then
+                        If yc > 0 Then
                             BaseY(gn) = CSng(-Log10(yc * 0.001))
                         Else : BaseY(gn) = 4
                         End If
@@ -295,11 +302,6 @@ Public Class WB_Data_class
                 End If
 
                 gn = gn + 1
-
-                If gn > GNLLSQ_Pre_Post.MaxPtsPerSet Then
-                    MsgBox("The number of data points per scan exceeds the present limit.  This is probably the result of restoring a fit from an older program version where the maximum was smaller (current default is 2048 to handle interference scans).  Try exiting and restarting the program.  If this does not work, increase the MaxPtsPerSet value in the " & TheProgramExeName & ".ini file, and then try again.", MsgBoxStyle.Exclamation, TheProgram)
-                    GoTo TidyUp
-                End If
             Else
                 ' This point has been despiked.
                 yc = yc
