@@ -46,7 +46,7 @@ Partial Module Whole_boundary
             '(either of those may be dummied out, however).
             If (Current_Fit.GraphOptions.ShowExtraData) Then
                 ' NP grows so the extra curve fits in its own slot.
-                If UBound(Current_Fit.GraphOptions.ExtraData) > NP Then
+                If UBound(Current_Fit.GraphOptions.ExtraData) >= NP Then
                     NP = UBound(Current_Fit.GraphOptions.ExtraData) + 1
                 End If
             End If
@@ -149,9 +149,9 @@ Partial Module Whole_boundary
                     ' In DeltaC mode each point becomes the data minus the reference set
                     ' interpolated at the same x, and the reference set's fringe shift is removed
                     ' as well.
-                    YTR = YTR - Current_Fit.Data.Scans.FringeShift(Current_Fit.Data.Scans.SetMap(Current_Fit.Data.ReferenceMap(I)))
+                    YTR = YTR - Current_Fit.Data.Scans.FringeShift(Current_Fit.Data.Scans.SetMap(Current_Fit.Data.ReferenceMap(IP)))
                     If (Current_Fit.Data.Scans.DoMatch <> 0) Then
-                        YTR = YTR + (Current_Fit.Data.Scans.Offset(Current_Fit.Data.Scans.SetMap(I)) - Current_Fit.Data.Scans.Offset(Current_Fit.Data.Scans.SetMap(Current_Fit.Data.ReferenceMap(I))))
+                        YTR = YTR + (Current_Fit.Data.Scans.Offset(Current_Fit.Data.Scans.SetMap(IP)) - Current_Fit.Data.Scans.Offset(Current_Fit.Data.Scans.SetMap(Current_Fit.Data.ReferenceMap(IP))))
                     End If
                     For Col = 0 To Current_Fit.Data.Scans.DespikedPoints(IP) - 1
                         x(Col + MR) = Current_Fit.Data.Scans.DespikedX(Col, IP) * Current_Fit.XScaleFactor
@@ -160,9 +160,9 @@ Partial Module Whole_boundary
                         If Current_Fit.CorrectZero Then
                             ' This shifts the fit by its own value at the first despiked x of the
                             ' set.
-                            y(Col + J) -= Current_Fit.CalcSignal(Current_Fit.Data.Scans.DespikedX(0, IP), IP)
+                            y(Col + J) -= Current_Fit.CalcSignal(Current_Fit.Data.Scans.DespikedX(0, IP), IP) * Current_Fit.YScaleFactor
                         End If
-                        Current_Fit.Data.Scans.InterpolateData(x(Col + MR), Current_Fit.Data.ReferenceMap(I), refyy)
+                        Current_Fit.Data.Scans.InterpolateData(x(Col + MR), Current_Fit.Data.ReferenceMap(IP), refyy)
                         y(Col + MR) = (Current_Fit.Data.Scans.DespikedY(Col, IP) - refyy - YTR) * Current_Fit.YScaleFactor
 
                     Next Col
@@ -175,7 +175,7 @@ Partial Module Whole_boundary
                         x(Col + J) = x(Col + MR)
                         y(Col + J) = Current_Fit.CalcSignal(Current_Fit.Data.Scans.DespikedX(Col, IP), IP) * Current_Fit.YScaleFactor 'x, y pairs. The fit
                         If Current_Fit.CorrectZero Then
-                            y(Col + J) -= Current_Fit.CalcSignal(Current_Fit.Data.Scans.DespikedX(0, IP), IP)
+                            y(Col + J) -= Current_Fit.CalcSignal(Current_Fit.Data.Scans.DespikedX(0, IP), IP) * Current_Fit.YScaleFactor
                         End If
                         y(Col + MR) = (Current_Fit.Data.Scans.DespikedY(Col, IP) - YTR) * Current_Fit.YScaleFactor
                         ' The TIN term goes onto the fit when the extra curve is shown and comes
@@ -282,15 +282,15 @@ Partial Module Whole_boundary
                         .PeColor.ViewingStyle = ViewingStyle.Monochrome
                     End If
                     .PeLegend.Location = LegendLocation.Right
-                    For I = 0 To Current_Fit.NSets - 1
-                        J = (II - Current_Fit.NSets) + I  'set # for each residual
+                    For I = 0 To Current_Fit.NSets - 1 Step M
+                        J = (II - N) + (I \ M)  'set # for each residual
                         IP = J * NP
                         .PePlot.Methods(J) = SGraphPlottingMethods.Bitmap
                         For Col = 0 To Current_Fit.SetCounts(I) - 1
                             x(Col + IP) = Current_Fit.XScaleFactor * gfitCurrentFit.X(Col, I)
-                            ' Rows sit at -(I+1) on an inverted axis running from -II to -1, so
-                            ' set 0 is drawn at the top.
-                            y(Col + IP) = -(I + 1) 'I + 1 is used here so that the axes extents include 1 when NSets = 1. The axes and data are inverted.
+                            ' Rows sit at -(I \ M + 1) on an inverted axis running from -II to -1,
+                            ' so set 0 is drawn at the top.
+                            y(Col + IP) = -(I \ M + 1) 'I + 1 is used here so that the axes extents include 1 when NSets = 1. The axes and data are inverted.
                             xx = Current_Fit.Resid(Col, I)
                             ' Residuals are clamped to 0.0001 inside the fixed Z range of
                             ' +/-0.048, so every value falls within the colour scale.
@@ -307,7 +307,7 @@ Partial Module Whole_boundary
                         If (Current_Fit.SetCounts(I) < NP) Then 'in unevenly dimensioned datasets.
                             For Col = Current_Fit.SetCounts(I) To NP - 1
                                 x(Col + IP) = x(Current_Fit.SetCounts(I) - 1 + IP)
-                                y(Col + IP) = -(I + 1)
+                                y(Col + IP) = -(I \ M + 1)
                                 r(Col + IP) = 0
                             Next
                         End If
@@ -333,13 +333,13 @@ Partial Module Whole_boundary
                     .PeAnnotation.Line.YAxisShow = True
                     .PeGrid.WorkingAxis = 0
                     .PeGrid.LineControl = GridLineControl.None
-                    For I = 0 To Current_Fit.NSets - 1
+                    For I = 0 To Current_Fit.NSets - 1 Step M
                         ' I \ M maps each set to the residual subset of its display group.
                         J = (II - N) + (I \ M) 'set # for each residual
                         .PePlot.SubsetLineTypes(J) = LineType.ThinSolid
                         If gfitCurrentFit.GraphOptions.ColorsVaried Then
                             If gfitCurrentFit.GraphOptions.UseRainbowColors Then
-                                .PePlot.SubsetColors(J) = ConvertColors.ColorFromAHSB(255, ((Current_Fit.NSets - 1 - I) * 280 / (Current_Fit.NSets - 1)), 1, 0.5) 'Draw spectrum in decending order (Many colors)
+                                .PePlot.SubsetColors(J) = ConvertColors.ColorFromAHSB(255, ((N - (I \ M)) * 280 / N), 1, 0.5) 'Draw spectrum in decending order (Many colors)
                             Else
                                 .PePlot.SubsetColors(J) = ColorTranslator.FromOle(DefaultScrColors(((I + 1) Mod 14)))
                             End If
