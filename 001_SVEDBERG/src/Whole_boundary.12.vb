@@ -235,7 +235,7 @@ GraphYSetErr:
         epsvalue /= (gscnCurrentScans.DespikedX(gscnCurrentScans.SetEndsRight(gscnCurrentScans.SetMap(UBound(gscnCurrentScans.DespikedX, 2))), UBound(gscnCurrentScans.DespikedX, 2)) - targetrmax)
         For ieps = 1 To UBound(gscnCurrentScans.DespikedX, 2) - 1
             fakey = gscnCurrentScans.ScanDifference(ieps, UBound(gscnCurrentScans.DespikedX, 2), targetrmax, _
-                gscnCurrentScans.DespikedX(gscnCurrentScans.SetEndsRight(ieps), ieps))
+                gscnCurrentScans.DespikedX(gscnCurrentScans.SetEndsRight(gscnCurrentScans.SetMap(ieps)), ieps))
             crit = fakey / (gscnCurrentScans.DespikedX(gscnCurrentScans.SetEndsRight(gscnCurrentScans.SetMap(ieps)), ieps) - targetrmax)
             If crit <= epsvalue Then Exit For
         Next ieps
