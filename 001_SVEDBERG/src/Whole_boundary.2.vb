@@ -316,10 +316,11 @@ Partial Module Whole_boundary
                 Try
                     ' In Binary mode, FilePut writes the string's characters without a length
                     ' prefix, so the file holds only the table text.
+                    IO.File.Delete(wcpath.FileName)
                     FileOpen(f_id, wcpath.FileName, OpenMode.Binary)
                 Catch ex As Exception
                     MsgBox("Cannot open file " + wcpath.FileName + " for writing. Aborting...", MsgBoxStyle.Exclamation, TheProgram)
-                    Exit Sub
+                    GoTo cleanup
                 End Try
                 Try
                     gfrmMainForm.Cursor = Cursors.WaitCursor
@@ -327,7 +328,8 @@ Partial Module Whole_boundary
                 Catch ex As Exception
                     MsgBox("Error - '" & Err.Description & "' during text write operation. Aborting...", MsgBoxStyle.Exclamation, TheProgram)
                     gfrmMainForm.Cursor = Cursors.Default
-                    Exit Sub
+                    FileClose(f_id)
+                    GoTo cleanup
                 End Try
                 FileClose(f_id)
             End If
