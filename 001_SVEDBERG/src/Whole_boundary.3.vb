@@ -81,7 +81,9 @@ Partial Module Whole_boundary
                 Pmult = 1
                 If Not .Data.DeltaC Then
                     ' sets with baseline files
-                    .SetLabels(.NSets) = .SetLabels(.NSets) & " -BL"
+                    For i = 0 To .NSets - 1
+                        .SetLabels(i) = .SetLabels(i) & " -BL"
+                    Next i
                 End If
             End If
 
@@ -126,7 +128,7 @@ Partial Module Whole_boundary
                         End If
                         ' Top of LSQ Set should not exceed top of PL Set
                         If (.Data.Scans.DespikedX(.Data.Scans.SetEndsLeft(m), .Data.ReferenceMap(i)) < .Data.Scans.DespikedX(.Data.Scans.SetEndsLeft(.Data.Scans.SetMap(i)), .Data.DespikedMap(i))) Then
-                            LookingForValue = .Data.Scans.DespikedX(.Data.Scans.SetEndsLeft(i), .Data.DespikedMap(i))
+                            LookingForValue = .Data.Scans.DespikedX(.Data.Scans.SetEndsLeft(.Data.Scans.SetMap(i)), .Data.DespikedMap(i))
                             StartSet = .Data.Scans.SetEndsLeft(m)
                             StopSet = .Data.Scans.DespikedPoints(i) - 1
                             For j = StartSet To StopSet
@@ -151,7 +153,7 @@ Partial Module Whole_boundary
                             StartSet = .Data.Scans.SetEndsRight(.Data.Scans.SetMap(i))
                             StopSet = .Data.Scans.SetEndsLeft(.Data.Scans.SetMap(i)) - 1
                             For j = StartSet To StopSet Step -1
-                                If .Data.Scans.DespikedX(j, i) <= LookingForValue Then Exit For
+                                If .Data.Scans.DespikedX(j, .Data.DespikedMap(i)) <= LookingForValue Then Exit For
                             Next j
                             If j <= .Data.Scans.SetEndsLeft(.Data.Scans.SetMap(i)) Then
                                 MsgBox("There are no overlapping regions between scan " & Format(i + 1, "") & _
@@ -341,7 +343,7 @@ ErrFinished:
                         StartPos = StartPos - .Offset(j) + .Offset(.SetMap(0))
                     End If
                     ' The first included scan keeps a shift of 0.
-                    If j > 0 Then
+                    If I > 0 Then
                         Diff = Abs(StartPos - PrevStartPos)
                         ' A jump of more than half a fringe between consecutive scans is counted
                         ' in whole fringes and added to the running shift. CShort rounds half to
@@ -448,7 +450,7 @@ ErrFinished:
             PrintLine(2, linea)
             i = 0
             Do
-                Input(1, linea)
+                linea = LineInput(1)
                 linea = LTrim(linea)
                 var = linea.Split(" "c, ","c, Tab)
                 temp = CSng(Val(var(0)))
@@ -634,14 +636,14 @@ ErrFinished:
                 If Not .Interference Then
                     FindMatchIndices(OurStart, OurStop, i)
                 End If
+                Midpoint1 = 0.0F : Intensity1 = 0.0F : Intensity2 = 0.0F
                 For j = OurStart To OurStop
-                    Midpoint1 = 0.0F : Intensity1 = 0.0F : Intensity2 = 0.0F
                     k = .SetMap(i)
                     w = .DespikedY(j, i) - .Offset(k)
                     Midpoint1 += w : Intensity2 += w ^ 2
-                    rmsmatchy += Intensity2 - ((Midpoint1 ^ 2) / (OurStop - OurStart + 1))
-                    tw += OurStop - OurStart + 1
                 Next j
+                rmsmatchy += Intensity2 - ((Midpoint1 ^ 2) / (OurStop - OurStart + 1))
+                tw += OurStop - OurStart + 1
             Next i
             rms = CSng(Sqrt(rmsmatchy / tw))
         End With
