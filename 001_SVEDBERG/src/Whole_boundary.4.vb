@@ -311,9 +311,9 @@ errlabel:
                     Next
                 End If
                 If ShowCorrected Then
-                    ' The correction is indexed by the plotted position m, not by the scan index
-                    ' k*mref.
-                    correct = gscnCurrentScans.FringeShift(m) + gscnCurrentScans.Offset(m)
+                    ' The correction is indexed by the scan that SetMap gives for k*mref, not by
+                    ' the plotted position m.
+                    correct = gscnCurrentScans.FringeShift(gscnCurrentScans.SetMap(k * mref)) + gscnCurrentScans.Offset(gscnCurrentScans.SetMap(k * mref))
                     For j = 0 To gscnCurrentScans.DespikedPoints(k * mref) - 1
                         yData(j + i) -= correct
                     Next
