@@ -432,6 +432,8 @@ Partial Module Whole_boundary
                     Loop
                     Dummy = "The calculated total loading concentration is " & Dummy & " " & .ParmUnits(0)
                     Dummy = Dummy & " with a " & VB.Format(100 * gfitCurrentFit.ConfidenceLevel) & "% confidence interval of " & LS2 & " to " & LS1
+                Else
+                    Dummy = "The calculated total loading concentration is " & VB.Format(Loading, a) & " " & .ParmUnits(0)
                 End If
                 Dummy = Dummy & "."
                 rtb.AppendTextLine(Dummy)
