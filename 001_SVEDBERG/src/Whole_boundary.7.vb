@@ -465,7 +465,7 @@ Partial Module Whole_boundary
                 FileGet(hdl, .Data.SolventViscosity)
             End If
             If .Data.IsS20w Then
-                If vnum < 6.31 Then
+                If vnum < 6.31F Then
                     MsgBox("This fit was saved using a program version that did not store the solvent viscosity and " & _
                             "vbar at 20 degrees values needed for conversion from raw sedimentation coefficients to " & _
                             "s(20,w) units. (Sorry about that!). Therefore please confirm that information in the following dialog box.", MsgBoxStyle.Information, TheProgram)
@@ -484,7 +484,7 @@ Partial Module Whole_boundary
                 Else
                     ' This is an exact comparison on a Single, so only files written by 6.31 take
                     ' this path.
-                    If vnum = 6.31 Then
+                    If vnum = 6.31F Then
                         Dim vOneMinusVStar As Single = 1 - .Data.Vbar20 * 0.998234 : Dim vOneMinusRhov As Single = 1 - .Data.Vbar(0) * .Data.SolventDensity
                         ' With both vbars at 0.73 and a density of 1.0, this is 0.271289 /
                         ' 0.27054, about 1.0028.
