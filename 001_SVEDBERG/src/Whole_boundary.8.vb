@@ -484,10 +484,10 @@ Partial Module Whole_boundary
                         .YFit(pos, setc) = -3.4E+38F
                     End If
                     If .WasAborted Then
-                        ' The flag is cleared after the message, so a later position can report
-                        ' again.
+                        ' The flag is cleared and the simulation stops after the message.
                         .WasAborted = False
                         MsgBox("Error" & ErrorToString(Err.Number) & " during Simulate routine, aborting.", MsgBoxStyle.Exclamation, TheProgram)
+                        Exit Sub
                     End If
                 Next
             Next
