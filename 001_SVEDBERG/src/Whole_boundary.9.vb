@@ -221,6 +221,7 @@ Partial Module Whole_boundary
                 gscnCurrentScans.ScanDirectories(WorkingSet) = outPath
 
                 ' FileClose() without arguments closes every open file, including number 1.
+                If Len(Dir(OutString)) Then Kill(OutString)
                 FileOpen(1, OutString, OpenMode.Binary)
                 Line1 = CommentLine & vbCrLf
                 If gscnCurrentScans.Interference Then
@@ -338,7 +339,7 @@ ErrorHandler:
             For RowNum = 0 To FitGraph.TinPts - 1
                 GWC(RowNum) = FitGraph.TIN(RowNum, 1)
             Next RowNum
-            PEvsetEx(gra.PeSpecial.HObject, 2140, CInt(2 * (FitGraph.NSets / Modulus) * gra.PeData.Points), gra.PeData.Points,
+            PEvsetEx(gra.PeSpecial.HObject, 2140, CInt(2 * Num * gra.PeData.Points), gra.PeData.Points,
                      GWC, 0)
 
             ' HorScale is the first residual subset: just after the 2 * Num curve subsets, or one
