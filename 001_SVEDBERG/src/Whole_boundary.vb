@@ -174,7 +174,7 @@ Partial Module Whole_boundary
             '** RIN and TIN calcs
             If .DoTIN Then
 
-                If .AlternateTINRIN And (.Iterations \ 2 = 0) Then
+                If .AlternateTINRIN And (.Iterations Mod 2 = 0) Then
                     'Do the RINs first
                 Else
                     '** Handle the TIN here to start with.
@@ -213,7 +213,7 @@ Partial Module Whole_boundary
 
             '** Handle RIN
             If .DoRIN Then
-                If .AlternateTINRIN And (.Iterations \ 2 = 1) Then
+                If .AlternateTINRIN And (.Iterations Mod 2 = 1) Then
                     'Do the TINs first
                 Else
                     ReDim .RIN(.NSets - 1)
