@@ -114,7 +114,7 @@ Partial Module Whole_boundary
         With gfitCurrentFit
             For Scani = 0 To UBound(.Data.Scans.DespikedPoints)
                 Set1 = .Data.Scans.SetMap(Scani)
-                For rp = .Data.Scans.DespikedPoints(Scani) - 1 To .Data.Scans.SetEndsLeft(Scani) Step -1
+                For rp = .Data.Scans.DespikedPoints(Scani) - 1 To .Data.Scans.SetEndsLeft(Set1) Step -1
                     ' The right end becomes the last point at or below FitRMax. If none
                     ' qualifies, the old value stays.
                     If (.Data.Scans.DespikedX(rp, Scani) <= .FitRMax) Then
@@ -125,7 +125,7 @@ Partial Module Whole_boundary
                 ' Keep the right end at least one point past the left end, but no further than
                 ' the last point.
                 If .Data.Scans.SetEndsRight(Set1) <= .Data.Scans.SetEndsLeft(Set1) Then .Data.Scans.SetEndsRight(Set1) = .Data.Scans.SetEndsLeft(Set1) + 1
-                If .Data.Scans.SetEndsRight(Set1) > .Data.Scans.DespikedPoints(Set1) - 1 Then .Data.Scans.SetEndsRight(Set1) = .Data.Scans.DespikedPoints(Set1) - 1
+                If .Data.Scans.SetEndsRight(Set1) > .Data.Scans.DespikedPoints(Scani) - 1 Then .Data.Scans.SetEndsRight(Set1) = .Data.Scans.DespikedPoints(Scani) - 1
             Next
             .Data.RMaxFromS = False
         End With
@@ -341,7 +341,7 @@ pa_ol_bad:
             elapsedtime += x(i) - x(i - 1)
             integral += (x(i) - x(i - 1)) * (y(i) + y(i - 1))
         Next
-        T1 = CSng(integral / (2.0F * elapsedtime))
+        If elapsedtime > 0 Then T1 = CSng(integral / (2.0F * elapsedtime)) Else If k > 0 Then T1 = y(0)
         Pesgo1.PeString.SubTitle = "mean temperature over this time interval = " & Format(T1, "#00.00") & " °C"
         Pesgo1.PeFont.SizeTitleCntl = 1.3
 
@@ -355,8 +355,10 @@ pa_ol_bad:
         Pesgo1.PePlot.Allow.PointsPlusLine = True
 
         ' Arrays are passed by their first element together with the count k.
-        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, x(0), k)
-        Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, y(0), k)
+        If k > 0 Then
+            Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2135, x(0), k)
+            Gigasoft.ProEssentials.Api.PEvset(Pesgo1.PeSpecial.HObject, 2140, y(0), k)
+        End If
         ' Reinitialize must come before autoscaling so the axes see the new data. The image is
         ' reset afterwards.
         Pesgo1.PeFunction.Reinitialize()
