@@ -203,6 +203,7 @@ Friend Class frmAnalMenu
                 If FileName = frmFormMainArray(count).Fit.SavedFileName Then
                     result = MsgBox("Analysis " & FileName & " is currently open. Do you want to clone a copy into a new window?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, TheProgram)
                     If result = MsgBoxResult.Yes Then
+                        gfrmCurrentfrmMain = frmFormMainArray(count)
                         mnuClone.PerformClick()
                     End If
                     Exit Sub
@@ -499,6 +500,15 @@ NewTreeErrHandler:
                     For i = 0 To mintAnalCount - 1
                         frmFormMainArray(0).Focus()
                         frmFormMainArray(0).Close()
+                        If Cancel = True Then
+                            MultipleSaveDialog.Dispose()
+                            CloseWithoutQuery = False
+                            DidSaveCheck = False
+                            CloseWithSave = False
+                            IsMultipleWindowClose = False
+                            Cancel = False
+                            Exit Sub
+                        End If
                     Next
                 Case Windows.Forms.DialogResult.Cancel
                     Exit Sub
@@ -1011,7 +1021,7 @@ ByVal e As System.EventArgs) Handles mnuCloseNavTreeContextMenuItem.Click
 Format(Me.trvAnalTree.Font.Size))
         ' An empty reply, including Cancel, leaves the font as it is.
         If response = "" Then Exit Sub
-        NewSize = CSng(response)
+        If Not Single.TryParse(response, NewSize) Then NewSize = 0
         ' Only sizes from 6 to 14 points are accepted. Anything outside that range just beeps and
         ' leaves the font unchanged.
         If NewSize < 6 Or NewSize > 14 Then
@@ -1081,6 +1091,7 @@ Format(Me.trvAnalTree.Font.Size))
         Dim OptionsForm As Preferences
         OptionsForm = New Preferences()
         OptionsForm.ShowDialog()
+        OptionsForm.Dispose()
 
     End Sub
 
