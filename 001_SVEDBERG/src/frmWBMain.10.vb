@@ -58,7 +58,7 @@ Partial Friend Class frmWBMain
 
             If gintMarkerDragged < 5 Then
                 strMsg = "dragging position marker"
-                If gintMarkerDragged = 4 Then
+                If gintMarkerDragged = 3 Then
                     strMsg = strMsg & "s..."
                 Else
                     strMsg = strMsg & "..."
@@ -115,9 +115,9 @@ Partial Friend Class frmWBMain
                 sngX = .PeGrid.Configure.ManualMaxX : sngY = .PeGrid.Configure.ManualMaxY
                 .PeFunction.ConvPixelToGraph(intSubset, rr, tr, sngX, sngY, , , True)
             End With
-            pbCutoff.Top = br + graSetMeniscus.Top
-            pbCutoff.Left = sngScreenX + graSetMeniscus.Left
-            pbCutoff.Width = rr - br
+            pbCutoff.Top = sngScreenY + graSetMeniscus.Top
+            pbCutoff.Left = lr + graSetMeniscus.Left
+            pbCutoff.Width = rr - lr
             pbCutoff.Visible = True
             pbCutoff.BringToFront()
             Exit Sub
