@@ -334,13 +334,13 @@ Partial Friend Class frmWBMain
                                 Call AverageMeniscus()
                                 dblX = Me.Fit.Data.Scans.Meniscus
                                 graSetMeniscus.PeAnnotation.Line.XAxis(gintMarkerDragged - 1) = dblX
-                                AddtoLog("Meniscus position set as " & txtMeniscus.Text & " cm, as suggested by the Meniscus Wizard.")
+                                AddtoLog("Meniscus position set as " & Format(dblX, "0.0000") & " cm, as suggested by the Meniscus Wizard.")
                             End If
                         Else
                             If Me.Fit.Data.Scans.MeniscusSet Then
-                                AddtoLog("Meniscus position changed to " & txtMeniscus.Text & " cm.")
+                                AddtoLog("Meniscus position changed to " & Format(dblX, "0.0000") & " cm.")
                             Else
-                                AddtoLog("Meniscus position set as " & txtMeniscus.Text & " cm.")
+                                AddtoLog("Meniscus position set as " & Format(dblX, "0.0000") & " cm.")
                             End If
                         End If
                         Me.txtMeniscus.Text = Format(dblX, "0.0000")
@@ -440,7 +440,7 @@ Partial Friend Class frmWBMain
                                 If dblNewMeniscus < Fit.Data.Scans.DespikedX(0, 0) Then
                                     'move range up to meniscus edge...
                                     graSetMeniscus.PeAnnotation.Line.XAxis(4) = Fit.Data.Scans.DespikedX(0, 0)
-                                    graSetMeniscus.PeAnnotation.Line.XAxis(5) = graSetMeniscus.PeAnnotation.Line.XAxis(3) + dblRange
+                                    graSetMeniscus.PeAnnotation.Line.XAxis(5) = graSetMeniscus.PeAnnotation.Line.XAxis(4) + dblRange
                                 Else
                                     graSetMeniscus.PeAnnotation.Line.XAxis(4) = dblX - dblRange
                                 End If
