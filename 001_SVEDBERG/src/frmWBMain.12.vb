@@ -191,7 +191,7 @@ Partial Friend Class frmWBMain
 
                 'Find most recent
                 'First look in any 6 digit directory in this directory, and get the highest date
-                strSearchString = Format(Month(Now), "00") & Format(Microsoft.VisualBasic.DateAndTime.Day(Now), "00") & Format((Year(Now) Mod 100), "00")
+                strSearchString = Format((Year(Now) Mod 100), "00") & Format(Month(Now), "00") & Format(Microsoft.VisualBasic.DateAndTime.Day(Now), "00")
                 Err.Clear()
                 If (Dir(Fit.DataFromDirectory & "\" & strSearchString, FileAttribute.Directory) <> "") Then
                     If Err.Number Then
@@ -247,8 +247,8 @@ Partial Friend Class frmWBMain
             '    6) c:\xladata\yymmdd
             '    7) c:\xlidata
             '    8) c:\xladata
-            ThisDir = Disk & "xlawin\xlidata" & strMostRecentYear
-            strTemp = Disk & "xlawin\xladata" & ThisDir
+            ThisDir = Disk & "xlawin\xlidata\" & strMostRecentYear
+            strTemp = Disk & "xlawin\xladata\" & strMostRecentYear
             Err.Clear()
             If (Dir(ThisDir & "\*.*", FileAttribute.Normal) <> "") Then
                 Fit.DataFromDirectory = ThisDir
@@ -273,8 +273,8 @@ Partial Friend Class frmWBMain
             End If
             'Try XLIDATA if XLAWIN\XLIDATA failed
             If FindDataDirective = 0 Then
-                ThisDir = Disk & "xlidata" & strMostRecentYear
-                strTemp = Disk & "xladata" & ThisDir
+                ThisDir = Disk & "xlidata\" & strMostRecentYear
+                strTemp = Disk & "xladata\" & strMostRecentYear
                 Err.Clear()
                 If (Dir(ThisDir & "\*.*", FileAttribute.Normal) <> "") Then
                     Fit.DataFromDirectory = ThisDir
@@ -665,7 +665,7 @@ nextdisk:
             MsgBox("Unable to locate scan " & FileName & "; aborting edit.", MsgBoxStyle.Exclamation, TheProgram)
             Exit Sub
         End Try
-        gfrmMainForm.WindowState = FormWindowState.Maximized
+        gfrmMainForm.WindowState = LastState
         gfrmMainForm.Enabled = True
         fntNew = New System.IO.FileInfo(FileName)
         Dim nLenTheFileName As Short
@@ -711,9 +711,9 @@ nextdisk:
         ' state here. Checked means the item is being unchecked, which is logged as removed from
         ' the fit.
         If lstFileList.GetItemChecked(e.Index) Then
-            AddtoLog("Removed scan " & lstFileList.Text & " from data to be fitted.")
+            AddtoLog("Removed scan " & lstFileList.GetItemText(lstFileList.Items(e.Index)) & " from data to be fitted.")
         Else
-            AddtoLog("Returned scan " & lstFileList.Text & " to data to be fitted.")
+            AddtoLog("Returned scan " & lstFileList.GetItemText(lstFileList.Items(e.Index)) & " to data to be fitted.")
         End If
     End Sub
 
