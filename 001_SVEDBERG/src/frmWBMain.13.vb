@@ -402,6 +402,10 @@ Partial Friend Class frmWBMain
         Unhighlight(txtParmGuess(Index))
         strFormat = StripForm(Fit.ParmFormats(intParmIndex))
         If Fit.WasAborted = False Then
+            If Not IsNumeric(txtParmGuess(Index).Text) Then
+                txtParmGuess(Index).Text = Format(Fit.IntToExt(Fit.Parms(intParmIndex), intParmIndex), strFormat)
+                GoTo Error_Value
+            End If
             sngTempValue = txtParmGuess(Index).Text
             ' Values beyond ±1e38 are refused, which keeps them under the Single maximum of about
             ' 3.4e38.
@@ -539,7 +543,7 @@ Error_Value:
             ' The stored temperature comes from the text, which has already been rounded to 0.1
             ' °C. It is assigned before the change test below.
             Fit.Data.Scans.SampleTemp = txtTempInput.Text
-            If Math.Abs(sngTempTemp - sngOrigTemp) / sngOrigTemp > 0.00001 Then
+            If Math.Abs(sngTempTemp - sngOrigTemp) / Math.Abs(sngOrigTemp) > 0.00001 Then
                 ResetUnits()
                 AddtoLog("The sample temperature was changed to " & txtTempInput.Text & " C.")
                 If Fit.Data.IsS20w Then
