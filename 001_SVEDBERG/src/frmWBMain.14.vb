@@ -237,7 +237,7 @@ Partial Friend Class frmWBMain
                     MatchYWithDeviation(TestValue)
                     ' A tie counts as better, so the further-back window wins on equal deviation.
                     If TestValue <= BestMatch Then
-                        If iback < 3 Then
+                        If iback <= 3 Then
                             BestMatch = TestValue
                             BestMatchLeft = Fit.Data.Scans.MatchLeft
                             BestMatchRight = Fit.Data.Scans.MatchRight
@@ -513,7 +513,7 @@ Partial Friend Class frmWBMain
                 chkOffset.Enabled = True
             End If
             Fit.Data.DeltaC = False
-            If chkOffset.Checked Then Fit.ParmsFitted(19) = 0
+            If chkOffset.Checked Then Fit.ParmsFitted(20) = 0
             grpBaseline.Enabled = True
             If Fit.DataLoaded Then
                 Fit.InvalidateFitData()
