@@ -243,7 +243,7 @@ Partial Friend Class frmWBMain
                 End Try
             ElseIf dlgChoice = Windows.Forms.DialogResult.Cancel Then
                 If Fit.Data.UseBaseline Then
-                    AddtoLog("The existing baseline scan " & Fit.Data.BaseName & Path.DirectorySeparatorChar & Fit.Data.BasePath & " was removed.")
+                    AddtoLog("The existing baseline scan " & Fit.Data.BasePath & Path.DirectorySeparatorChar & Fit.Data.BaseName & " was removed.")
                     Fit.Data.UseBaseline = False
                     ' The baseline arrays are kept at one element with BasePoints 0 rather than
                     ' released.
@@ -423,6 +423,7 @@ AddReportErr:
             If Fit.DoRIN Then entry = entry & "Jitter will be removed by fitting the RIN. "
         End If
         AddtoLog(entry)
+        Recursive = False
     End Sub
     Private Sub spnCell_ValueChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles spnCell.ValueChanged
         If IsInitializing Or mblnSettingButtons Then Exit Sub
