@@ -46,7 +46,7 @@ Partial Friend Class frmWBMain
                 ReDim ss(2000)
                 ReDim s(2000)
                 Do
-                    Input(intFID, BufL)
+                    BufL = LineInput(intFID)
                     BufL = LTrim(BufL)
                     ' Space, comma and tab all separate columns, and LTrim stops leading blanks
                     ' from producing an empty first token. A row with fewer than two tokens throws
@@ -70,18 +70,18 @@ Partial Friend Class frmWBMain
                 rtbLog.SelectionIndent = gintReportIndent
                 If intNumPeaks > 1 Then
                     intN = intNumPeaks
-                    For i = 0 To intNumPeaks - 1
+                    For i = intNumPeaks - 1 To 0 Step -1
                         ' Peaks under 0.0001 of the total area (0.01%) are dropped by shifting the
                         ' later entries down one place.
                         If PeakFractions(i) < 0.0001 Then
                             rtbLog.AppendTextLine("Eliminated peak at " & Format(LogBase10.Rounded(PeakS(i), 3), "") & " S with fractional area of only " & Format(100 * PeakFractions(i), "0.0000") & "%.")
-                            If i < intN - 1 Then
-                                For intRInput = i + 1 To intN - 1
+                            For intRInput = i + 1 To intNumPeaks
+                                If intRInput < intNumPeaks Then
                                     PeakAreas(intRInput - 1) = PeakAreas(intRInput)
                                     PeakS(intRInput - 1) = PeakS(intRInput)
-                                    intPeaks(intRInput - 1) = intPeaks(intRInput)
-                                Next
-                            End If
+                                End If
+                                intPeaks(intRInput - 1) = intPeaks(intRInput)
+                            Next
                             intNumPeaks = intNumPeaks - 1
                         End If
                     Next
