@@ -45,9 +45,13 @@ Partial Friend Class frmWBMain
                 rtbLog.AppendTextLine("Found f/f0 ratio = " & Format(fratio) & ".")
             End If
             ' Returns here with only fratio and FoundFRatio set.
-            If FOverF0Only Then Exit Sub
+            If FOverF0Only Then
+                FileClose(filenum)
+                Exit Sub
+            End If
             If Not AskFirst Then
                 If MsgBox("Do you want to use the vbar, density, fitting range, and other parameters from the SEDFIT temporary parameters file?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Import from c(s)") = MsgBoxResult.No Then
+                    FileClose(filenum)
                     Exit Sub
                 End If
                 rtbLog.AppendTextLine("Accepting further parameters from the SEDFIT temporary parameters file...")
@@ -148,7 +152,7 @@ Partial Friend Class frmWBMain
                 End If
                 Fit.ParmsFitted(18) = 0
             Else
-                If Fit.ParmsFitted(18) > 0 Then
+                If Fit.ParmsFitted(18) >= 0 Then
                     rtbLog.AppendTextLine("Turned off fitting of meniscus.")
                 End If
                 Fit.ParmsFitted(18) = -1
@@ -161,7 +165,7 @@ Partial Friend Class frmWBMain
                 End If
                 Fit.ParmsFitted(19) = 0
             Else
-                If Fit.ParmsFitted(19) > 0 Then
+                If Fit.ParmsFitted(19) >= 0 Then
                     rtbLog.AppendTextLine("Turned off fitting of cell base.")
                 End If
                 Fit.ParmsFitted(19) = -1
