@@ -92,6 +92,7 @@ Partial Friend Class frmWBMain
                 AddtoLog("Fitting of parameter " & Fit.ParmLabels(ShownParmsMap(index)) & " was turned on.")
             Else
                 chkFitParm(index).Text = "No"
+                If chkFitParm(index).CheckState = System.Windows.Forms.CheckState.Unchecked Then Fit.ParmsFitted(ShownParmsMap(index)) = NLLSQClass.ParmStatusEnum.NotFitted
                 AddtoLog("Fitting of parameter " & Fit.ParmLabels(ShownParmsMap(index)) & " was turned off.")
             End If
             ' mblnSettingButtons is True while the form sets the boxes itself. In that case the
