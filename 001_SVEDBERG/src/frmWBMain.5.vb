@@ -279,7 +279,7 @@ Partial Friend Class frmWBMain
                 End If
             End If
             Fit.Data.Scans.Interference = False
-            Fit.Data.Scans.Fluorescence = True
+            Fit.Data.Scans.Fluorescence = False
             chkDespike.Enabled = True
             txtSpikeThreshold.Enabled = True
             fraJitter.Enabled = False
@@ -616,7 +616,6 @@ Partial Friend Class frmWBMain
                 IsDirty = True
                 AddtoLog("The parameter accuracy criterion for fit conversion was changed to " & txtAccuracyInput.Text & "%.")
             End If
-            IsDirty = True
         End If
     End Sub
 
