@@ -45,8 +45,8 @@ Partial Friend Class frmWBMain
                         If (.Meniscus > formerMeniscus) Then
                             If (chkJitterAuto.CheckState) Then
                                 If (Fit.Data.Scans.MatchMethod = ScanClass.MatchMethods.matcMeniscus) Then
-                                    .MatchLeft = .MatchLeft - .Meniscus + formerMeniscus
-                                    .MatchRight = .MatchRight - .Meniscus + formerMeniscus
+                                    .MatchLeft = .MatchLeft + .Meniscus - formerMeniscus
+                                    .MatchRight = .MatchRight + .Meniscus - formerMeniscus
                                     MatchY()
                                     changeMatchLimits = True
                                 Else
