@@ -309,6 +309,8 @@ Partial Friend Class frmWBMain
                     ' re-enables the form and clears the progress bar.
                     MsgBox("Error - '" & Err.Description & "' during scan loading. Aborting...", MsgBoxStyle.Exclamation, TheProgram)
                     Cursor = System.Windows.Forms.Cursors.Default
+                    ReDim Preserve FilesAdded(Count - 1)
+                    If Count = 0 Then Fit.WasAborted = True
                 End Try
             Else
                 Fit.WasAborted = True
@@ -328,6 +330,7 @@ Partial Friend Class frmWBMain
             lblUserPrompt.Text = ""
             ProgressBar1.Value = 0
             Cursor = System.Windows.Forms.Cursors.Default
+            gfrmMainForm.Enabled = True
             Fit.WasAborted = True
         End Try
     End Sub
