@@ -130,9 +130,18 @@ Partial Friend Class frmWBMain
                     Next I
                 End If
             Else ' in untested state
+                ' The rows already shown were placed for the old count, so every row is loaded again.
+                For I = 0 To PrevShownParms - 1
+                    RemoveHandler txtParmGuess(I).Leave, AddressOf Me.txtParmGuess_Leave
+                    RemoveHandler chkFitParm(I).CheckStateChanged, AddressOf Me.chkFitParm_CheckStateChanged
+                    lblParameterName(I).Dispose() : txtParmGuess(I).Dispose() : chkFitParm(I).Dispose()
+                Next
+                For I = 0 To Col1
+                    LoadGuessRow(I, 0, 0)
+                Next
                 If mintStep <> 0 Then MaxRow1ForCol2 = 2 * StepSY - 1
-                For I = PrevShownParms - 1 To MaxRow1ForCol2
-                    LoadGuessRow(I, ColOffset, PrevShownParms - 1)
+                For I = Col1 + 1 To MaxRow1ForCol2
+                    LoadGuessRow(I, ColOffset, Col1 + 1)
                     Me.txtParmGuess(I).Tag = Format(ShownParmsMap(I))
                     Me.lblParameterName(I).Visible = True
                     Me.txtParmGuess(I).Visible = True
