@@ -61,6 +61,7 @@ Partial Class frmWBMain
             'statement is unnecessary, may as well  return if this  is the same step
             'repeatedly gain and lose working status from the recursive  call caused
             'in ActivatePanel by the recursive call on SetButtons
+            mblnSettingButtons = False
             Exit Sub
         Else
             Initialized = False
@@ -480,7 +481,7 @@ Partial Class frmWBMain
                 Else
                     chkShowLegend.Checked = True
                 End If
-                spnLoadEveryN.Value = Fit.GraphOptions.N
+                spnGraphEveryN.Value = Fit.GraphOptions.N
                 If Fit.DoTIN Then
                     Fit.GraphOptions.ShowExtraData = True
                 End If
