@@ -512,6 +512,7 @@ ErrorHandler:
         ' An empty first slot means no scans are loaded, and the list stays empty after the
         ' Clear above.
         If Fit.Data.Scans.ScanList(0) Is Nothing Then
+            mblnSettingButtons = False
             Exit Sub
         End If
 
