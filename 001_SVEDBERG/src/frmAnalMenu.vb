@@ -521,6 +521,7 @@ NewTreeErrHandler:
         Else
             For Each frm As Form In Me.MdiChildren
                 frm.Close()
+                If Cancel Then Exit For
             Next
         End If
         ' The shared close flags are reset so a later single-window close prompts normally.
