@@ -426,8 +426,8 @@ Partial Friend Class frmWBMain
                                     'move it down to left edge
                                     graSetMeniscus.PeAnnotation.Line.XAxis(5) = Fit.Data.Scans.DespikedX(Fit.Data.Scans.DespikedPoints(0) - 1, 0)
                                     ' The far line is pinned to the last despiked radius of scan
-                                    ' 0, and the dropped line is pulled back by the range width.
-                                    graSetMeniscus.PeAnnotation.Line.XAxis(4) = graSetMeniscus.PeAnnotation.Line.XAxis(4) - dblRange
+                                    ' 0, and the dropped line sits the range width below it.
+                                    graSetMeniscus.PeAnnotation.Line.XAxis(4) = graSetMeniscus.PeAnnotation.Line.XAxis(5) - dblRange
                                 Else
                                     graSetMeniscus.PeAnnotation.Line.XAxis(5) = dblX + dblRange
                                 End If
