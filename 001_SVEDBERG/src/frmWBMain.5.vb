@@ -466,6 +466,7 @@ Partial Friend Class frmWBMain
                 End If
             End If
             Fit.Data.Scans.Interference = True
+            Fit.Data.Scans.Fluorescence = False
             chkDespike.Enabled = False
             txtSpikeThreshold.Enabled = False
             ' The jitter and fringe controls are enabled only after the meniscus is set. Until
