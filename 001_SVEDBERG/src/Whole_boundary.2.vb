@@ -175,6 +175,7 @@ Partial Module Whole_boundary
                         For j = 0 To gfitCurrentFit.NumSpecies - 1
                             ci(j) = Exp(gfitCurrentFit.Parms(3 * (j) + 0))
                         Next j
+                        If gfitCurrentFit.Species1Negative Then ci(0) = -ci(0)
                     End If
                     ' The row count is computed as Long so that NSets * MaxCount cannot overflow
                     ' Integer.
@@ -189,8 +190,8 @@ Partial Module Whole_boundary
                             ' column per species.
                             line = Format(n + 1, "") & tabstr & Format(gfitCurrentFit.XScaleFactor * gfitCurrentFit.X(j, n), ten_thousand) & tabstr & Format(gfitCurrentFit.YFit(j, n) * gfitCurrentFit.YScaleFactor, ten_thousand)
                             ' This is a linear weight in X applied to every species. For example,
-                            ' Parms(20) = 0.1 and X = 7.5 give onorm = 1 + 0.1 * 1 = 1.1.
-                            onorm = CSng(1 + gfitCurrentFit.Parms(20) * (gfitCurrentFit.X(j, n) - 6.5))
+                            ' Parms(21) = 0.1 and X = 7.5 give onorm = 1 + 0.1 * 1 = 1.1.
+                            onorm = CSng(1 + gfitCurrentFit.Parms(21) * (gfitCurrentFit.X(j, n) - 6.5))
                             For i = 0 To gfitCurrentFit.NumSpecies - 1
                                 line = line & tabstr & Format(onorm * ci(i) * gfitCurrentFit.Species(j, n, i) * gfitCurrentFit.YScaleFactor, ten_thousand)
                             Next i

@@ -300,6 +300,7 @@ GraphError:
             For j = 0 To p.NumSpecies - 1
                 FFactor(j) = Exp(p.Parms(3 * j))
             Next
+            If p.Species1Negative Then FFactor(0) = -FFactor(0)
         End If
 
         For i = 0 To numpts - 1
@@ -323,11 +324,11 @@ GraphError:
                     YSet(i + (k * numpts)) -= FFactor(k - 1) * p.ReferenceSpecies(i, index, k - 1)
                 Next
             End If
-            If Not p.Parms(20) = 0 Then
+            If Not p.Parms(21) = 0 Then
                 For j = 1 To p.NumSpecies
-                    ' Applies a linear radial factor centred at 6.5 to the unscaled X. Parms(20) =
+                    ' Applies a linear radial factor centred at 6.5 to the unscaled X. Parms(21) =
                     ' 0.1 at x = 7.0 multiplies the curve by 1.05.
-                    YSet(i + (j * numpts)) = CSng(YSet(i + (j * numpts)) * (1 + (p.Parms(20) * (p.X(i, index) - 6.5))))
+                    YSet(i + (j * numpts)) = CSng(YSet(i + (j * numpts)) * (1 + (p.Parms(21) * (p.X(i, index) - 6.5))))
                 Next
             End If
 

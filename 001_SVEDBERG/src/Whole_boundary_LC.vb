@@ -30,6 +30,7 @@ Partial Module Whole_boundary
                 For i = 0 To .NumSpecies - 1
                     SpeciesFrac(i) = Exp(.Parms(3 * i))
                 Next
+                If .Species1Negative Then SpeciesFrac(0) = -SpeciesFrac(0)
             End If
         End With
 
