@@ -375,7 +375,7 @@ metlabel:
                         RawY(i, iset) = 4
                     End If
                 Else
-                    If iarg > 0 Then
+                    If vointens > 0 Then
                         RawY(i, iset) = CSng(-Math.Log10(vointens / 1000))
                     Else
                         RawY(i, iset) = 4
