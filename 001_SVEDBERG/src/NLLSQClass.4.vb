@@ -279,7 +279,7 @@ Partial Public Class NLLSQClass
                 'vary colors?
                 If GraphOptions.ColorsVaried Then
                     If gfitCurrentFit.GraphOptions.UseRainbowColors Then
-                        Pesgo1.PePlot.SubsetColors(j) = ConvertColors.ColorFromAhsb(255, (((NSets - 1) \ NewN - j) * 280) / ((NSets - 1) / NewN), 1.0#, 0.5#)
+                        Pesgo1.PePlot.SubsetColors(j) = ConvertColors.ColorFromAhsb(255, (((NSets - 1) \ NewN - j) * 280) / Math.Max((NSets - 1) / NewN, 1), 1.0#, 0.5#)
                     Else
                         Pesgo1.PePlot.SubsetColors(j) = ColorTranslator.FromOle(DefaultScrColors((WhichDataSet + 1) Mod 14))
                     End If

@@ -162,7 +162,7 @@ Partial Module Whole_boundary
             pe3do1.PeString.SubsetLabels(SubsetCount) = gscnCurrentScans.ScanList(gscnCurrentScans.SetMap(j))
             ' Hues are spread from 280 down to 0 degrees. For NSsPts = 5, subsets 0, 1 and 4 get
             ' 280, 210 and 0. The index is offset by one from SubsetCount.
-            pe3do1.PePlot.SubsetColors(SubsetCount + 1) = ColorFromAhsb(255, (NSsPts - 1 - SubsetCount) * 280.0 / (NSsPts - 1), 1, 0.5)
+            pe3do1.PePlot.SubsetColors(SubsetCount + 1) = ColorFromAhsb(255, (NSsPts - 1 - SubsetCount) * 280.0 / Math.Max(NSsPts - 1, 1), 1, 0.5)
             If UseCorrected Then
                 ' Corrected data subtracts both the fringe shift and the matching offset. Both are
                 ' indexed by the mapped scan, not by the column j.
