@@ -112,7 +112,7 @@ Partial Module Whole_boundary
                             ' right end, the pair has no usable overlap and the fit is aborted.
                             LookingForValue = .Data.Scans.DespikedX(.Data.Scans.SetEndsLeft(m), .Data.ReferenceMap(i))
                             StartSet = .Data.Scans.SetEndsLeft(.Data.Scans.SetMap(i))
-                            StopSet = .Data.Scans.DespikedPoints(i) - 1
+                            StopSet = .Data.Scans.DespikedPoints(.Data.DespikedMap(i)) - 1
                             For j = StartSet To StopSet
                                 If .Data.Scans.DespikedX(j, .Data.DespikedMap(i)) >= LookingForValue Then Exit For
                             Next j
@@ -130,7 +130,7 @@ Partial Module Whole_boundary
                         If (.Data.Scans.DespikedX(.Data.Scans.SetEndsLeft(m), .Data.ReferenceMap(i)) < .Data.Scans.DespikedX(.Data.Scans.SetEndsLeft(.Data.Scans.SetMap(i)), .Data.DespikedMap(i))) Then
                             LookingForValue = .Data.Scans.DespikedX(.Data.Scans.SetEndsLeft(.Data.Scans.SetMap(i)), .Data.DespikedMap(i))
                             StartSet = .Data.Scans.SetEndsLeft(m)
-                            StopSet = .Data.Scans.DespikedPoints(i) - 1
+                            StopSet = .Data.Scans.DespikedPoints(.Data.ReferenceMap(i)) - 1
                             For j = StartSet To StopSet
                                 If .Data.Scans.DespikedX(j, .Data.ReferenceMap(i)) >= LookingForValue Then Exit For
                             Next j
