@@ -186,7 +186,7 @@ Partial Module Whole_boundary
                 End If
                 If gscnCurrentScans.DoMatch Then
                     If gfitCurrentFit.DoRIN Then
-                        PrintTable(Index + 1, colmMatch) = VB.Format(gscnCurrentScans.Offset(y) + gfitCurrentFit.RIN(y), S)
+                        PrintTable(Index + 1, colmMatch) = VB.Format(gscnCurrentScans.Offset(y) + gfitCurrentFit.RIN(Index), S)
                     Else
                         PrintTable(Index + 1, colmMatch) = VB.Format(gscnCurrentScans.Offset(y), S)
                     End If
