@@ -249,7 +249,7 @@ Public Class WB_Data_class
         gn = 0
         Dim xp() As String
         Do
-            Input(ng, flags)
+            flags = LineInput(ng)
             flags = LTrim$(flags)
             ' Tokens may be separated by spaces, commas or tabs. The first is x, the next
             ' non-empty one is y, and the one after that is the reference, which is 0 when absent.
