@@ -330,7 +330,7 @@ Public Class ScanClass
         'Read stream of numbers representing the digitized scan
         i = 0
 metlabel:
-        Input(infile, isearch)
+        isearch = LineInput(infile)
         isearch = LTrim(isearch)
         Dim IsearchArray() As String = isearch.Split(New Char() {" "c, ","c, ControlChars.Tab})
         votemp = CSng(Val(IsearchArray(0)))
