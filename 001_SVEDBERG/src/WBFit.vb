@@ -524,6 +524,7 @@ Whole_boundary.gfitCurrentFit.Parms(3 * (Whole_boundary.gfitCurrentFit.MConstrai
                 If WasAborted Then
                     WasAborted = False
                     MsgBox("Error" & ErrorToString(Err.Number) & " during Simulate routine, aborting.", MsgBoxStyle.Exclamation, ThePROGRAM)
+                    Exit Sub
                 End If
             Next
         Next
