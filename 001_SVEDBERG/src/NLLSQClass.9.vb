@@ -21,16 +21,16 @@ Partial Public Class NLLSQClass
             Dim s As String
             s = My.Settings.LastDataDirectory
             Err.Clear()
-            ' As in RestoreFit, an error from Dir resumes inside the block and Err.Number picks
-            ' the fallback folder.
-            If Len(s) > 0 And Dir(s, vbDirectory) <> "" Then
-                If Err.Number = 0 Then
-                    dlg.InitialDirectory = s
-                ElseIf SaveToDir <> "" Then
-                    dlg.InitialDirectory = SaveToDir
-                Else
-                    dlg.InitialDirectory = DataFromDirectory
-                End If
+            ' As in RestoreFit, an error from Dir resumes past the test, so Err.Number and the
+            ' test decide between the saved directory and the fallback.
+            Dim sFound As Boolean
+            sFound = Len(s) > 0 AndAlso Dir(s, vbDirectory) <> ""
+            If Err.Number = 0 And sFound Then
+                dlg.InitialDirectory = s
+            ElseIf SaveToDir <> "" Then
+                dlg.InitialDirectory = SaveToDir
+            Else
+                dlg.InitialDirectory = DataFromDirectory
             End If
         ElseIf SaveToDir <> "" Then
             dlg.InitialDirectory = SaveToDir
