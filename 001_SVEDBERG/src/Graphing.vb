@@ -707,6 +707,7 @@ Module Graphing
                 If System.Math.Abs(.PeGrid.Zoom.MinX) > dblAbs Then dblAbs = System.Math.Abs(.PeGrid.Zoom.MinX)
                 If .PeGrid.Configure.XAxisScaleControl = ScaleControl.FixedWholeNumbers Then
                     lngBase = CShort(.PeGrid.Zoom.MinX + 0.499999) 'set smallest tick as whole number
+                    lngXOrder = lngBase
                 Else
                     dblNum = .PeGrid.Zoom.MaxX - .PeGrid.Zoom.MinX 'range in data
                     lngXOrder = 10 ^ (Int(Math.Log(dblAbs) / Math.Log(10)) - 1) 'handles powers of 10, makes base 1 less
