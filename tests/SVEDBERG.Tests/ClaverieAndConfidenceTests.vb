@@ -57,6 +57,7 @@ Public Class ClaverieAndConfidenceTests
     Public Sub BootstrapChosenInTheDialogRunsItsRounds()
         Dim frm As frmWBMain = FittedAnalysis()
         Dim Fit As WBFit = gfitCurrentFit
+        Dim ShowIterations As Short = Fit.ShowIterations
         WhenShown(Of ConfidenceForm)(Sub(f)
                                          f.optBootstrapSigma.Checked = True
                                          f.txtRounds.Value = 20
@@ -69,6 +70,8 @@ Public Class ClaverieAndConfidenceTests
         Assert.True(Fit.ConfidenceIntervalsComputed)
         Assert.Equal(20, Fit.ParameterSets.GetLength(1))
         Assert.True(frm.cmdGraphBootstrap.Enabled)
+        ' The iteration display is left as the fit had it.
+        Assert.Equal(ShowIterations, Fit.ShowIterations)
     End Sub
 
 End Class

@@ -63,4 +63,38 @@ Public Class DialogTests2
         Assert.InRange(M / gfitCurrentFit.IntToExt(4.5! / DfromS(4.5!), 2), 0.999, 1.001)
     End Sub
 
+    ''' <summary>A link made in the constraints dialog is dropped by Cancel and kept by OK.</summary>
+    <Fact>
+    Public Sub ConstraintsDialogDropsALinkOnCancelAndKeepsItOnOk()
+        Dim frm As frmWBMain = NewAnalysis(2)
+        frm.spnSpecies.Value = 2
+        WhenShown(Of ConstraintForm)(Sub(f)
+                                         f._optLinkTo_1.Checked = True
+                                         f.CancelButton_Renamed.PerformClick()
+                                     End Sub)
+        frm.cmdSetConstraints.PerformClick()
+        Assert.Equal(0, CInt(gfitCurrentFit.NumSConstraints))
+        Assert.Equal(0, CInt(gfitCurrentFit.DoConstraints))
+        WhenShown(Of ConstraintForm)(Sub(f)
+                                         f._optLinkTo_1.Checked = True
+                                         f.OkButton.PerformClick()
+                                     End Sub)
+        frm.cmdSetConstraints.PerformClick()
+        Assert.Equal(1, CInt(gfitCurrentFit.NumSConstraints))
+    End Sub
+
+    ''' <summary>The F-statistics calculator opens on the fit's own critical F: as many parameters as were fitted.</summary>
+    <Fact>
+    Public Sub FStatisticsCalculatorGivesTheFitsCriticalF()
+        FittedAnalysis()
+        Dim Shown, Expected As Single
+        WhenShown(Of F_stat_calc_form)(Sub(f)
+                                           Shown = f.F_Output.Value
+                                           Expected = FDISTRIB.CriticalF(1 - NUMINPUT.CvSng(f.Probability.Text) / 100, gfitCurrentFit.NParms, gfitCurrentFit.GetNDF())
+                                           f.OkButton.PerformClick()
+                                       End Sub)
+        gfrmMainForm.mnuFStatisticsCalculator.PerformClick()
+        Assert.InRange(Shown / Expected, 0.999, 1.001)
+    End Sub
+
 End Class

@@ -85,6 +85,39 @@ Public Class PageSlipTests
         Next
         Assert.False(frm.IsDisposed)
         Assert.Equal(6.01!, gfitCurrentFit.Parms(18))
+        ' A box left holding no number keeps the guess.
+        Dim Answer = AnsweringYes()
+        Box.Text = "-"
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {EventArgs.Empty})
+        Answer.Dispose()
+        Assert.Equal(6.01!, gfitCurrentFit.Parms(18))
+    End Sub
+
+    ''' <summary>The data type chosen on the load page is the only type flag left set.</summary>
+    <Fact>
+    Public Sub ChoosingADataTypeClearsTheOtherTypes()
+        Dim frm As frmWBMain = NewAnalysis(0, False)
+        With frm.Fit.Data.Scans
+            frm.optFluorescence.Checked = True
+            Assert.True(.Fluorescence)
+            frm.optInterference.Checked = True
+            Assert.True(.Interference)
+            Assert.False(.Fluorescence)
+            frm.optFluorescence.Checked = True
+            frm.optAbsorbance.Checked = True
+            Assert.False(.Fluorescence Or .Interference)
+        End With
+    End Sub
+
+    ''' <summary>The model signal that the TIN and residual graphs take is the fitted curve less the baseline offset.</summary>
+    <Fact>
+    Public Sub TheModelSignalIsTheFitLessTheOffset()
+        Dim frm As frmWBMain = FittedAnalysis()
+        With frm.Fit
+            .Parms(20) = 0.1!
+            Dim Curve As Double = .fcn(50, 0)
+            Assert.Equal(Curve - 0.1, .CalcSignal(.X(50, 0), 0), 4)
+        End With
     End Sub
 
     <Fact>
