@@ -41,7 +41,7 @@ Public Class MonoBehaviourTests
     Public Sub ASavedAnalysisIsFirstInTheRecentListAfterExitAndANewStart()
         Dim Answer = AnsweringYes()
         Dim frm As frmWBMain = NewAnalysis(3)
-        Dim FileName As String = Path.Combine(Path.GetTempPath(), "h15-" & Guid.NewGuid().ToString("N") & ".sved")
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "svedberg-test-" & Guid.NewGuid().ToString("N") & ".sved")
         frm.Fit.SaveFit1(FileName)
         File.Delete(FileName)
         gfrmMainForm.mnuExit.PerformClick()

@@ -5,7 +5,7 @@ Public Class SaveRestoreTests
 
     ''' <summary>Saves Saved with SaveFit1 and reads the file back into a new analysis window.</summary>
     Private Shared Function SaveAndRestore(ByVal Saved As WBFit) As WBFit
-        Dim FileName As String = Path.Combine(Path.GetTempPath(), "h8-" & Guid.NewGuid().ToString("N") & ".sved")
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "svedberg-test-" & Guid.NewGuid().ToString("N") & ".sved")
         Saved.SaveFit1(FileName)
         Assert.Equal(FileName, gfrmMainForm.mnuRecentFile(0).Text)
         gfrmMainForm.mnuFileNew_Click(Nothing, EventArgs.Empty)
@@ -100,7 +100,7 @@ Public Class SaveRestoreTests
 
     <Fact>
     Public Sub SaveAsWritesTheAnalysisToTheFileNamedInTheSaveDialog()
-        Dim FileName As String = Path.Combine(Path.GetTempPath(), "h8-" & Guid.NewGuid().ToString("N") & ".sved")
+        Dim FileName As String = Path.Combine(Path.GetTempPath(), "svedberg-test-" & Guid.NewGuid().ToString("N") & ".sved")
         ' Types the name into the save dialog and presses its Save button; other questions get Yes.
         Dim Answer As New System.Windows.Forms.Timer With {.Interval = 300}
         AddHandler Answer.Tick, Sub()

@@ -86,7 +86,7 @@ Friend Module TestAnalysis
 
     ''' <summary>Saves frm's analysis to a new file (its name in FileName), closes frm and opens the file from the recent list.</summary>
     Friend Function ReopenedFromRecentList(ByVal frm As frmWBMain, Optional ByRef FileName As String = Nothing) As frmWBMain
-        FileName = Path.Combine(Path.GetTempPath(), "h8-" & Guid.NewGuid().ToString("N") & ".sved")
+        FileName = Path.Combine(Path.GetTempPath(), "svedberg-test-" & Guid.NewGuid().ToString("N") & ".sved")
         frm.Fit.SaveFit1(FileName)
         frm.Close()
         gfrmMainForm.mnuRecentFile_Click(gfrmMainForm.mnuRecentFile(0), EventArgs.Empty)
