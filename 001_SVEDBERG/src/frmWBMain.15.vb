@@ -199,7 +199,7 @@ Partial Friend Class frmWBMain
     End Sub
     Private Sub cmdBaselineSelect_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdBaselineSelect.Click
         Dim fname As String
-        Dim blnByChannel, blnAborted As Boolean
+        Dim blnByChannel, blnRead As Boolean
         Dim bytChannel As Short
 
         fname = ""
@@ -227,8 +227,8 @@ Partial Friend Class frmWBMain
                 End If
                 ' The inner Try reports read failures. The outer one covers the file dialog.
                 Try
-                    Fit.Data.ReadRawBaseline(fname, blnAborted, blnByChannel, bytChannel)
-                    If blnAborted Then
+                    Fit.Data.ReadRawBaseline(fname, blnRead, blnByChannel, bytChannel)
+                    If blnRead Then
                         Fit.Data.BaseName = Path.GetFileName(fname)
                         Fit.Data.BasePath = Path.GetDirectoryName(fname)
                         txtBaseline.Text = Fit.Data.BaseName
