@@ -38,9 +38,9 @@ Partial Module Whole_boundary
         Dim i As Integer
         Dim ncsize As Integer
         Dim ci(5), onorm As Single
-        Dim Pressbystart As CalcWait
+        Dim WaitWindow As CalcWait
         Dim m_Progress As Integer
-        Pressbystart = New CalcWait
+        WaitWindow = New CalcWait
 
         line = ""
         strTemp = ""
@@ -54,9 +54,9 @@ Partial Module Whole_boundary
                 Case 3      ' export X\Y pairs raw
                     ' Each dataset takes two columns, X and its value, so NSets datasets give 2 *
                     ' NSets columns.
-                    Pressbystart.TextBox1.Text = "Creating table with " + Format(gfitCurrentFit.MaxCount, ten_groups) + " rows and " + Format(2 * gfitCurrentFit.NSets, ten_groups) + " columns..."
-                    Pressbystart.Show()
-                    Pressbystart.Refresh()
+                    WaitWindow.TextBox1.Text = "Creating table with " + Format(gfitCurrentFit.MaxCount, ten_groups) + " rows and " + Format(2 * gfitCurrentFit.NSets, ten_groups) + " columns..."
+                    WaitWindow.Show()
+                    WaitWindow.Refresh()
                     ' The first index of X is the point and becomes the row. The second index is
                     ' the dataset and becomes a column pair.
                     For j = 0 To UBound(gfitCurrentFit.X, 1)
@@ -79,7 +79,7 @@ Partial Module Whole_boundary
                             ' DoEvents lets a Cancel click set WasAborted while the loop runs.
                             System.Windows.Forms.Application.DoEvents()
                             If gfitCurrentFit.WasAborted Then
-                                Pressbystart.Close()
+                                WaitWindow.Close()
                                 ' The flag is reset so the next export does not stop at once. GoTo
                                 ' cleanup skips the save and clipboard steps, so nothing is
                                 ' written.
@@ -90,15 +90,15 @@ Partial Module Whole_boundary
                             ' number of rows in X. A larger value makes ProgressBar.Value throw,
                             ' which ends up in the Catch below.
                             m_Progress = CInt(100 * ((j + 1) / gfitCurrentFit.MaxCount))
-                            Pressbystart.ProgressBar1.Value = m_Progress
-                            Pressbystart.ProgressBar1.Refresh()
+                            WaitWindow.ProgressBar1.Value = m_Progress
+                            WaitWindow.ProgressBar1.Refresh()
                         End If
                     Next j
                     textfilename = "fit_data"
                 Case 4      ' export x\spy pairs scaled, not retentate
-                    Pressbystart.TextBox1.Text = "Creating table with " + Format(gfitCurrentFit.MaxCount, ten_groups) + " rows and " + Format(2 * gfitCurrentFit.NSets, ten_groups) + " columns..."
-                    Pressbystart.Show()
-                    Pressbystart.Refresh()
+                    WaitWindow.TextBox1.Text = "Creating table with " + Format(gfitCurrentFit.MaxCount, ten_groups) + " rows and " + Format(2 * gfitCurrentFit.NSets, ten_groups) + " columns..."
+                    WaitWindow.Show()
+                    WaitWindow.Refresh()
                     For j = 0 To UBound(gfitCurrentFit.X, 1)
                         line = ""
                         For k = 0 To UBound(gfitCurrentFit.X, 2)
@@ -115,13 +115,13 @@ Partial Module Whole_boundary
                         If ((j Mod 100) <> 0) Then
                             System.Windows.Forms.Application.DoEvents()
                             If gfitCurrentFit.WasAborted Then
-                                Pressbystart.Close()
+                                WaitWindow.Close()
                                 gfitCurrentFit.WasAborted = False
                                 GoTo cleanup
                             End If
                             m_Progress = CInt(100 * ((j + 1) / gfitCurrentFit.MaxCount))
-                            Pressbystart.ProgressBar1.Value = m_Progress
-                            Pressbystart.ProgressBar1.Refresh()
+                            WaitWindow.ProgressBar1.Value = m_Progress
+                            WaitWindow.ProgressBar1.Refresh()
                         End If
                     Next j
                     textfilename = "fit_function"
@@ -129,9 +129,9 @@ Partial Module Whole_boundary
                     ' Resid is computed here, before it is read, so the residuals match the
                     ' current fit.
                     gfitCurrentFit.CalcResiduals(False)
-                    Pressbystart.TextBox1.Text = "Creating table with " + Format(gfitCurrentFit.MaxCount, "") + " rows and " + Format(2 * gfitCurrentFit.NSets, "") + " columns..."
-                    Pressbystart.Show()
-                    Pressbystart.Refresh()
+                    WaitWindow.TextBox1.Text = "Creating table with " + Format(gfitCurrentFit.MaxCount, "") + " rows and " + Format(2 * gfitCurrentFit.NSets, "") + " columns..."
+                    WaitWindow.Show()
+                    WaitWindow.Refresh()
                     For j = 0 To UBound(gfitCurrentFit.X, 1)
                         line = ""
                         For k = 0 To UBound(gfitCurrentFit.X, 2)
@@ -148,13 +148,13 @@ Partial Module Whole_boundary
                         If ((j Mod 100) <> 0) Then
                             System.Windows.Forms.Application.DoEvents()
                             If gfitCurrentFit.WasAborted Then
-                                Pressbystart.Close()
+                                WaitWindow.Close()
                                 gfitCurrentFit.WasAborted = False
                                 GoTo cleanup
                             End If
                             m_Progress = CInt(100 * ((j + 1) / gfitCurrentFit.MaxCount))
-                            Pressbystart.ProgressBar1.Value = m_Progress
-                            Pressbystart.ProgressBar1.Refresh()
+                            WaitWindow.ProgressBar1.Value = m_Progress
+                            WaitWindow.ProgressBar1.Refresh()
                         End If
                     Next j
                     textfilename = "residuals"
@@ -179,9 +179,9 @@ Partial Module Whole_boundary
                     End If
                     ' The row count is computed as Long so that NSets * MaxCount cannot overflow
                     ' Integer.
-                    Pressbystart.TextBox1.Text = "Creating table with " + Format(CLng(gfitCurrentFit.NSets) * CLng(gfitCurrentFit.MaxCount), ten_groups) + " rows and " + Format(gfitCurrentFit.NumSpecies + 3, "") + " columns..."
-                    Pressbystart.Show(gfrmCurrentfrmMain)
-                    Pressbystart.Refresh()
+                    WaitWindow.TextBox1.Text = "Creating table with " + Format(CLng(gfitCurrentFit.NSets) * CLng(gfitCurrentFit.MaxCount), ten_groups) + " rows and " + Format(gfitCurrentFit.NumSpecies + 3, "") + " columns..."
+                    WaitWindow.Show(gfrmCurrentfrmMain)
+                    WaitWindow.Refresh()
                     ReDim lines(gfitCurrentFit.NSets - 1)
                     For n = 0 To gfitCurrentFit.NSets - 1
                         For j = 0 To UBound(gfitCurrentFit.X, 1)
@@ -204,13 +204,13 @@ Partial Module Whole_boundary
                         strTemp = strTemp & lines(n)
                         System.Windows.Forms.Application.DoEvents()
                         If gfitCurrentFit.WasAborted Then
-                            Pressbystart.Close()
+                            WaitWindow.Close()
                             gfitCurrentFit.WasAborted = False
                             GoTo cleanup
                         End If
                         m_Progress = CInt(100 * ((n + 1) / gfitCurrentFit.NSets))
-                        Pressbystart.ProgressBar1.Value = m_Progress
-                        Pressbystart.ProgressBar1.Refresh()
+                        WaitWindow.ProgressBar1.Value = m_Progress
+                        WaitWindow.ProgressBar1.Refresh()
                     Next n
                     textfilename = "species"
                 Case 8      ' export scan data from current dataset
@@ -222,9 +222,9 @@ Partial Module Whole_boundary
                     Gigasoft.ProEssentials.Api.PEvget(gfrmCurrentfrmMain.graSetMeniscus.PeSpecial.HObject, 2135, FileColX)
                     Gigasoft.ProEssentials.Api.PEvget(gfrmCurrentfrmMain.graSetMeniscus.PeSpecial.HObject, 2140, FileColY)
                     ncsize = gfrmCurrentfrmMain.graSetMeniscus.PeData.Points
-                    Pressbystart.TextBox1.Text = "Creating table with " + Format(ncsize, "") + " rows and " + Format(2 * gfrmCurrentfrmMain.graSetMeniscus.PeData.Subsets, "") + " columns..."
-                    Pressbystart.Show()
-                    Pressbystart.Refresh()
+                    WaitWindow.TextBox1.Text = "Creating table with " + Format(ncsize, "") + " rows and " + Format(2 * gfrmCurrentfrmMain.graSetMeniscus.PeData.Subsets, "") + " columns..."
+                    WaitWindow.Show()
+                    WaitWindow.Refresh()
                     For j = 0 To gfrmCurrentfrmMain.graSetMeniscus.PeData.Points - 1
                         line = ""
                         For k = 0 To gfrmCurrentfrmMain.graSetMeniscus.PeData.Subsets - 1
@@ -241,8 +241,8 @@ Partial Module Whole_boundary
                         line = line & crlfstr
                         strTemp = strTemp & line
                         If ((j Mod 100) <> 0) Then
-                            Pressbystart.ProgressBar1.Value = CInt(100 * ((j + 1) / gfrmCurrentfrmMain.graSetMeniscus.PeData.Points))
-                            Pressbystart.ProgressBar1.Refresh()
+                            WaitWindow.ProgressBar1.Value = CInt(100 * ((j + 1) / gfrmCurrentfrmMain.graSetMeniscus.PeData.Points))
+                            WaitWindow.ProgressBar1.Refresh()
                         End If
                     Next j
                     textfilename = "scan_data"
@@ -276,13 +276,13 @@ Partial Module Whole_boundary
             MsgBox("Error - '" & Err.Description & "' during data export. Aborting...", MsgBoxStyle.Exclamation, TheProgram)
             gfrmMainForm.Cursor = Cursors.Default
             gfrmMainForm.Enabled = True
-            Pressbystart.Close()
-            Pressbystart.Dispose()
+            WaitWindow.Close()
+            WaitWindow.Dispose()
             Exit Sub
         End Try
 
-        Pressbystart.Close()
-        Pressbystart.Dispose()
+        WaitWindow.Close()
+        WaitWindow.Dispose()
         gfrmMainForm.Activate()
 
         If blnWrite Then
@@ -349,7 +349,7 @@ Partial Module Whole_boundary
 
 cleanup:
         ' The Catch handler has already disposed the window, so that path never reaches this line.
-        If Pressbystart IsNot Nothing Then Pressbystart.Dispose()
+        If WaitWindow IsNot Nothing Then WaitWindow.Dispose()
         gfrmMainForm.Cursor = Cursors.Default
         gfrmMainForm.Enabled = True
 
