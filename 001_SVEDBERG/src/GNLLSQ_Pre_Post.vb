@@ -1655,7 +1655,7 @@ search1x:
 
                 ' −1 in ParmsFitted marks this parameter as held. SetParmsFitted and SetParmsMap
                 ' rebuild the fitted list, and NParms is restored from Nparmsstart at conferr.
-                fit.ParmsFitted(MapCopy(j)) = -1
+                fit.ParmsFitted(MapCopy(j)) = NLLSQClass.ParmStatusEnum.NotFitted
                 fit.SetParmsFitted()
                 fit.SetParmsMap()
 

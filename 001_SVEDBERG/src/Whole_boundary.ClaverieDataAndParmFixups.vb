@@ -391,9 +391,9 @@ ErrorHandler:
             FitSeq.Parms(3 * Count) = -87
             FitSeq.Parms(3 * Count + 1) = 10
             FitSeq.Parms(3 * Count + 2) = 3
-            FitSeq.ParmsFitted(3 * Count) = -2
-            FitSeq.ParmsFitted(3 * Count + 1) = -2
-            FitSeq.ParmsFitted(3 * Count + 2) = -2
+            FitSeq.ParmsFitted(3 * Count) = NLLSQClass.ParmStatusEnum.NotFittable
+            FitSeq.ParmsFitted(3 * Count + 1) = NLLSQClass.ParmStatusEnum.NotFittable
+            FitSeq.ParmsFitted(3 * Count + 2) = NLLSQClass.ParmStatusEnum.NotFittable
         Next Count
 
         ' Fitted parameters (ParmsFitted > -1) are renumbered 0, 1, 2, ... and ParmsMap maps each
@@ -436,16 +436,16 @@ ErrorHandler:
         FitSeq.Parms(12) = Log(0.01)
         FitSeq.Parms(13) = 10
         FitSeq.Parms(14) = 4
-        FitSeq.ParmsFitted(12) = -2
-        FitSeq.ParmsFitted(13) = -2
-        FitSeq.ParmsFitted(14) = -2
+        FitSeq.ParmsFitted(12) = NLLSQClass.ParmStatusEnum.NotFittable
+        FitSeq.ParmsFitted(13) = NLLSQClass.ParmStatusEnum.NotFittable
+        FitSeq.ParmsFitted(14) = NLLSQClass.ParmStatusEnum.NotFittable
 
         FitSeq.Parms(15) = Log(0.01)
         FitSeq.Parms(16) = 12
         FitSeq.Parms(17) = 3
-        FitSeq.ParmsFitted(15) = -2
-        FitSeq.ParmsFitted(16) = -2
-        FitSeq.ParmsFitted(17) = -2
+        FitSeq.ParmsFitted(15) = NLLSQClass.ParmStatusEnum.NotFittable
+        FitSeq.ParmsFitted(16) = NLLSQClass.ParmStatusEnum.NotFittable
+        FitSeq.ParmsFitted(17) = NLLSQClass.ParmStatusEnum.NotFittable
         FitSeq.ParmBounds(18, 0) = FitSeq.ParmBounds(12, 0)
         FitSeq.ParmBounds(18, 1) = FitSeq.ParmBounds(12, 1)
         FitSeq.ParmBounds(19, 0) = FitSeq.ParmBounds(13, 0)

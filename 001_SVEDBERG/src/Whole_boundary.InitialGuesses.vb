@@ -193,7 +193,7 @@ GraphYSetErr:
             .ParmsFitted(20) = .ParmsFitted(19)
             ' The inserted parameter starts unfitted, since -2 fails the > -1 test used when the
             ' map is rebuilt.
-            .ParmsFitted(19) = -2
+            .ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFittable
 
             .ParmBounds(21, 0) = .ParmBounds(20, 0)
             .ParmBounds(21, 1) = .ParmBounds(20, 1)

@@ -274,7 +274,7 @@ Partial Module Whole_boundary
                 ReDim Preserve .Parms(0 To TrueMaxParms - 1)
                 ReDim Preserve .ParmsFitted(0 To TrueMaxParms - 1)
                 ReDim Preserve .ParmsMap(0 To TrueMaxParms - 1)
-                .ParmsFitted(14) = -1 'ymenisc
+                .ParmsFitted(14) = NLLSQClass.ParmStatusEnum.NotFitted 'ymenisc
                 .ParmsMap(14) = -1 'ymenisc
             End If
             If .ConfidenceIntervalsComputed = 2 Then

@@ -605,27 +605,27 @@ MyHandler:
                 ' so they are fitted.
                 For I = 0 To 3 * .NumSpecies - 1
 
-                    .ParmsFitted(I) = -2
+                    .ParmsFitted(I) = NLLSQClass.ParmStatusEnum.NotFittable
 
                 Next I
 
                 If .DoTIN Or .DoRIN Then
 
-                    .ParmsFitted(20) = -2
-                    .ParmsFitted(21) = -1
+                    .ParmsFitted(20) = NLLSQClass.ParmStatusEnum.NotFittable
+                    .ParmsFitted(21) = NLLSQClass.ParmStatusEnum.NotFitted
 
                 Else
 
                     'Version 7.0.1
                     If .Data.DeltaC Then
 
-                        .ParmsFitted(20) = -1
-                        .ParmsFitted(21) = -2
+                        .ParmsFitted(20) = NLLSQClass.ParmStatusEnum.NotFitted
+                        .ParmsFitted(21) = NLLSQClass.ParmStatusEnum.NotFittable
 
                     Else
 
                         .ParmsFitted(20) = 0
-                        .ParmsFitted(21) = -1
+                        .ParmsFitted(21) = NLLSQClass.ParmStatusEnum.NotFitted
 
                     End If
 
@@ -641,11 +641,11 @@ MyHandler:
             ' kept. Every other type marks it -2.
             If .FuncType = 4 Then
 
-                If .ParmsFitted(19) < 0 Then .ParmsFitted(19) = -1
+                If .ParmsFitted(19) < 0 Then .ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFitted
 
             Else
 
-                .ParmsFitted(19) = -2
+                .ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFittable
 
             End If
 
@@ -653,11 +653,11 @@ MyHandler:
 
                 ' Fluorescence and interference data mark slot 3*MaxSpecies+3 as -2, and other
                 ' data mark it as -1.
-                .ParmsFitted(3 * .MaxSpecies + 3) = -2
+                .ParmsFitted(3 * .MaxSpecies + 3) = NLLSQClass.ParmStatusEnum.NotFittable
 
             Else
 
-                .ParmsFitted(3 * .MaxSpecies + 3) = -1
+                .ParmsFitted(3 * .MaxSpecies + 3) = NLLSQClass.ParmStatusEnum.NotFitted
 
             End If
 
@@ -672,9 +672,9 @@ MyHandler:
             ' when the species count has dropped.
             For I = gfitCurrentFit.OldSpecies To gfitCurrentFit.NumSpecies
 
-                If .ParmsFitted(3 * (I - 1)) = -2 Then .ParmsFitted(3 * (I - 1)) = (3 * (I - 1))
-                If .ParmsFitted(1 + 3 * (I - 1)) = -2 Then .ParmsFitted(1 + 3 * (I - 1)) = (1 + 3 * (I - 1))
-                If .ParmsFitted(2 + 3 * (I - 1)) = -2 Then .ParmsFitted(2 + 3 * (I - 1)) = (2 + 3 * (I - 1))
+                If .ParmsFitted(3 * (I - 1)) = NLLSQClass.ParmStatusEnum.NotFittable Then .ParmsFitted(3 * (I - 1)) = (3 * (I - 1))
+                If .ParmsFitted(1 + 3 * (I - 1)) = NLLSQClass.ParmStatusEnum.NotFittable Then .ParmsFitted(1 + 3 * (I - 1)) = (1 + 3 * (I - 1))
+                If .ParmsFitted(2 + 3 * (I - 1)) = NLLSQClass.ParmStatusEnum.NotFittable Then .ParmsFitted(2 + 3 * (I - 1)) = (2 + 3 * (I - 1))
 
                 ' Values below ln(0.0005), about -7.6, are raised to that floor.
                 If .Parms(3 * I) < Log(0.0005) Then .Parms(3 * I) = Log(0.0005)
@@ -687,9 +687,9 @@ MyHandler:
                 ' are added again.
                 For I = gfitCurrentFit.MaxSpecies To gfitCurrentFit.NumSpecies + 1 Step -1
 
-                    .ParmsFitted(3 * (I - 1)) = -2
-                    .ParmsFitted(1 + 3 * (I - 1)) = -2
-                    .ParmsFitted(2 + 3 * (I - 1)) = -2
+                    .ParmsFitted(3 * (I - 1)) = NLLSQClass.ParmStatusEnum.NotFittable
+                    .ParmsFitted(1 + 3 * (I - 1)) = NLLSQClass.ParmStatusEnum.NotFittable
+                    .ParmsFitted(2 + 3 * (I - 1)) = NLLSQClass.ParmStatusEnum.NotFittable
 
                 Next I
             End If
@@ -698,7 +698,7 @@ MyHandler:
             '** Initialize the parameters fitted and map to 0 if they have not
             '** yet been set.
 
-            If .ParmsFitted(0) = -2 Then
+            If .ParmsFitted(0) = NLLSQClass.ParmStatusEnum.NotFittable Then
                 .ParmsFitted(0) = 0
                 .ParmsFitted(1) = 0
                 .ParmsFitted(2) = 0
@@ -708,8 +708,8 @@ MyHandler:
                 ' Linked parameters marked -3 are released here before the active constraints mark
                 ' them again below. A constraint that has been removed therefore no longer holds
                 ' its parameter.
-                If .ParmsFitted(3 * I + 1) = -3 Then .ParmsFitted(3 * I + 1) = 0
-                If .ParmsFitted(3 * I + 2) = -3 Then .ParmsFitted(3 * I + 2) = 0
+                If .ParmsFitted(3 * I + 1) = NLLSQClass.ParmStatusEnum.GeneralConstraint Then .ParmsFitted(3 * I + 1) = 0
+                If .ParmsFitted(3 * I + 2) = NLLSQClass.ParmStatusEnum.GeneralConstraint Then .ParmsFitted(3 * I + 2) = 0
             Next I
 
             If (gfitCurrentFit.DoConstraints And 1) <> 0 Then
@@ -1133,16 +1133,16 @@ MyHandler:
         'Need to keep constraints in order
         If ParmDiff <> CInt(gfitCurrentFit.Data.DeltaC) And gfitCurrentFit.Data.DeltaC Then
             gfitCurrentFit.Parms(20) = 0
-            gfitCurrentFit.ParmsFitted(20) = -1
+            gfitCurrentFit.ParmsFitted(20) = NLLSQClass.ParmStatusEnum.NotFitted
         End If
 
         ' Turning TIN on resets parameters 20 and 21 and their marks to the values DoFitSetup uses
         ' for a first TIN setup.
         If J <> CInt(gfitCurrentFit.DoTIN) And gfitCurrentFit.DoTIN Then
             gfitCurrentFit.Parms(20) = 0
-            gfitCurrentFit.ParmsFitted(20) = -2
+            gfitCurrentFit.ParmsFitted(20) = NLLSQClass.ParmStatusEnum.NotFittable
             gfitCurrentFit.Parms(21) = 0
-            gfitCurrentFit.ParmsFitted(21) = -1
+            gfitCurrentFit.ParmsFitted(21) = NLLSQClass.ParmStatusEnum.NotFitted
         End If
 
         If CInt(gfitCurrentFit.DoTIN) <> J Or CInt(gfitCurrentFit.DoRIN) <> K Then
@@ -1166,11 +1166,11 @@ MyHandler:
             '** Modifications 7/19/99
             If gfitCurrentFit.FuncType = 4 Then
 
-                gfitCurrentFit.ParmsFitted(19) = -1
+                gfitCurrentFit.ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFitted
 
             Else
 
-                gfitCurrentFit.ParmsFitted(19) = -2
+                gfitCurrentFit.ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFittable
 
             End If
 

@@ -199,11 +199,11 @@ Partial Friend Class frmWBMain
         InitVariables()
         SetModel(False)
         For intLoop = 0 To Fit.MaxParms - 1
-            Fit.ParmsFitted(intLoop) = -2
+            Fit.ParmsFitted(intLoop) = NLLSQClass.ParmStatusEnum.NotFittable
         Next
         ' With MaxSpecies 6, slots 0 to 17 hold the species groups, so slot 18 is the first slot
         ' after them. Every slot starts at -2, and this one gets -1.
-        Fit.ParmsFitted(18) = -1
+        Fit.ParmsFitted(18) = NLLSQClass.ParmStatusEnum.NotFitted
         CheckMenuStatus()
         SetDefaultDir()
         InitPanelArray()

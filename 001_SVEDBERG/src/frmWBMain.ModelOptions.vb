@@ -344,7 +344,7 @@ Partial Friend Class frmWBMain
             AddtoLog("Turned on fitting of simple baseline offset.")
         Else
             Fit.Parms(3 * Fit.MaxSpecies + 2) = 0
-            Fit.ParmsFitted(3 * Fit.MaxSpecies + 2) = -2
+            Fit.ParmsFitted(3 * Fit.MaxSpecies + 2) = NLLSQClass.ParmStatusEnum.NotFittable
             If Fit.Data.DeltaC = False Then
                 ' Outside delta-c mode, turning the offset off checks TIN. This runs the TIN
                 ' handler, because the buttons flag is not set here.
@@ -391,7 +391,7 @@ Partial Friend Class frmWBMain
             Fit.DoRIN = True
             Fit.DoPostCalc = True
             Fit.Parms(3 * Fit.MaxSpecies + 2) = 0
-            Fit.ParmsFitted(3 * Fit.MaxSpecies + 2) = -2
+            Fit.ParmsFitted(3 * Fit.MaxSpecies + 2) = NLLSQClass.ParmStatusEnum.NotFittable
 
             AddtoLog("Turned on fitting of RIN.")
         Else
@@ -494,10 +494,10 @@ Partial Friend Class frmWBMain
                 ts = "Reset offset to zero. "
             End If
             Fit.Parms(20) = 0
-            If Fit.ParmsFitted(20) <> -1 Then
+            If Fit.ParmsFitted(20) <> NLLSQClass.ParmStatusEnum.NotFitted Then
                 ts &= "Turned off fitting of offset."
             End If
-            Fit.ParmsFitted(20) = -1
+            Fit.ParmsFitted(20) = NLLSQClass.ParmStatusEnum.NotFitted
             ' The baseline group stays disabled for as long as delta-c mode is on.
             grpBaseline.Enabled = False
             AddtoLog("Changed to delta-c mode with " & Format(spnSections.Value) & " sections. " & ts)
@@ -543,7 +543,7 @@ Partial Friend Class frmWBMain
                 .DoTIN = True
                 .DoPostCalc = True
                 .Parms(3 * .MaxSpecies + 2) = 0
-                .ParmsFitted(3 * .MaxSpecies + 2) = -2
+                .ParmsFitted(3 * .MaxSpecies + 2) = NLLSQClass.ParmStatusEnum.NotFittable
                 ' Unchecking the offset box runs its handler. For interference data without jitter
                 ' matching, that handler may also check RIN.
                 chkOffset.Checked = False
@@ -584,7 +584,7 @@ Partial Friend Class frmWBMain
             ' Behlke with cell base.
             Fit.FuncType = 3
             Fit.TheFitLabel = Format(Fit.NumSpecies) & " species fit, Behlke boundary function"
-            Fit.ParmsFitted(19) = -2 ' if this box is called when initializing it breaks!
+            Fit.ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFittable ' if this box is called when initializing it breaks!
             Fit.InvalidateFitResults()
             CheckSequenceStatus()
             IsDirty = True
@@ -622,7 +622,7 @@ Partial Friend Class frmWBMain
         If optMFM.Checked = True Then
             Fit.FuncType = 1
             Fit.TheFitLabel = Format(Fit.NumSpecies) & " species fit, MFM function"
-            Fit.ParmsFitted(19) = -2
+            Fit.ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFittable
             Fit.InvalidateFitResults()
             CheckSequenceStatus()
             IsDirty = True
@@ -638,7 +638,7 @@ Partial Friend Class frmWBMain
         If optSynthetic.Checked = True Then
             Fit.FuncType = 2
             Fit.TheFitLabel = Format(Fit.NumSpecies) & " species fit, synthetic boundary"
-            Fit.ParmsFitted(19) = -2
+            Fit.ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFittable
             Fit.InvalidateFitResults()
             CheckSequenceStatus()
             IsDirty = True

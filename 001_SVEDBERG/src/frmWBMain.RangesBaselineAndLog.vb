@@ -163,7 +163,7 @@ Partial Friend Class frmWBMain
         ReDim ShownParmsMap(Fit.MaxParms - 1)
         ShownParms = 0
         For i = 0 To Fit.MaxParms - 1
-            If Fit.ParmsFitted(i) <> -2 Then
+            If Fit.ParmsFitted(i) <> NLLSQClass.ParmStatusEnum.NotFittable Then
                 ShownParmsMap(ShownParms) = i
                 ShownParms += 1
             End If

@@ -147,7 +147,7 @@ Partial Friend Class frmWBMain
             ' ParmsFitted of -1 marks a parameter held fixed; values of 0 or more mark it as
             ' fitted.
             If CInt(temp) = 1 Then
-                If Fit.ParmsFitted(18) = -1 Then
+                If Fit.ParmsFitted(18) = NLLSQClass.ParmStatusEnum.NotFitted Then
                     rtbLog.AppendTextLine("Turned on fitting of meniscus.")
                 End If
                 Fit.ParmsFitted(18) = 0
@@ -155,12 +155,12 @@ Partial Friend Class frmWBMain
                 If Fit.ParmsFitted(18) >= 0 Then
                     rtbLog.AppendTextLine("Turned off fitting of meniscus.")
                 End If
-                Fit.ParmsFitted(18) = -1
+                Fit.ParmsFitted(18) = NLLSQClass.ParmStatusEnum.NotFitted
             End If
             Input(filenum, temp)
             Input(filenum, temp)
             If CInt(temp) = 1 Then
-                If Fit.ParmsFitted(19) = -1 Then
+                If Fit.ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFitted Then
                     rtbLog.AppendTextLine("Turned on fitting of cell base.")
                 End If
                 Fit.ParmsFitted(19) = 0
@@ -168,7 +168,7 @@ Partial Friend Class frmWBMain
                 If Fit.ParmsFitted(19) >= 0 Then
                     rtbLog.AppendTextLine("Turned off fitting of cell base.")
                 End If
-                Fit.ParmsFitted(19) = -1
+                Fit.ParmsFitted(19) = NLLSQClass.ParmStatusEnum.NotFitted
             End If
             Input(filenum, temp)
             ' Index 1 is the upper bound and index 0 the lower. Bounds are always stored but are
@@ -238,7 +238,7 @@ Partial Friend Class frmWBMain
             ' The baseline offset is fitted only when neither TIN nor RIN is used.
             If chkTIN.Checked = False And chkRIN.Checked = False Then
                 If chkOffset.Checked = True Then
-                    If Fit.ParmsFitted(20) = -1 Then
+                    If Fit.ParmsFitted(20) = NLLSQClass.ParmStatusEnum.NotFitted Then
                         rtbLog.AppendTextLine("Turned on fitting of baseline offset.")
                     End If
                     Fit.ParmsFitted(20) = 0
@@ -246,7 +246,7 @@ Partial Friend Class frmWBMain
                     If Fit.ParmsFitted(20) >= 0 Then
                         rtbLog.AppendTextLine("Turned off fitting of baseline offset.")
                     End If
-                    Fit.ParmsFitted(20) = -1
+                    Fit.ParmsFitted(20) = NLLSQClass.ParmStatusEnum.NotFitted
                 End If
             End If
 
