@@ -500,24 +500,19 @@ NewTreeErrHandler:
                     For i = 0 To mintAnalCount - 1
                         frmFormMainArray(0).Focus()
                         frmFormMainArray(0).Close()
-                        If Cancel = True Then
-                            MultipleSaveDialog.Dispose()
-                            CloseWithoutQuery = False
-                            DidSaveCheck = False
-                            CloseWithSave = False
-                            IsMultipleWindowClose = False
-                            Cancel = False
-                            Exit Sub
-                        End If
+                        If Cancel Then Exit For
                     Next
                 Case Windows.Forms.DialogResult.Cancel
                     Exit Sub
             End Select
             MultipleSaveDialog.Dispose()
-            ' Any MDI children still open after the array loop are closed here as well.
-            For Each frm As Form In Me.MdiChildren
-                frm.Close()
-            Next
+            ' Any MDI children still open after the array loop are closed here as well, unless a
+            ' window's own prompt was cancelled.
+            If Not Cancel Then
+                For Each frm As Form In Me.MdiChildren
+                    frm.Close()
+                Next
+            End If
         Else
             For Each frm As Form In Me.MdiChildren
                 frm.Close()
@@ -529,6 +524,7 @@ NewTreeErrHandler:
         DidSaveCheck = False
         CloseWithSave = False
         IsMultipleWindowClose = False
+        Cancel = False
 
     End Sub
 
