@@ -32,16 +32,13 @@ Partial Public Class NLLSQClass
             Err.Clear()
             ' If Dir raises on a bad path, Resume Next carries on past the test, so Err.Number
             ' and the test decide between the saved directory and the fallback.
-            Dim sFound As Boolean
-            sFound = Len(s) > 0 AndAlso Dir(s, vbDirectory) <> ""
+            Dim sFound As Boolean = Len(s) > 0 AndAlso Dir(s, vbDirectory) <> ""
             If Err.Number = 0 And sFound Then
                 gfrmMainForm.dlgFileOpen.InitialDirectory = s
+            ElseIf SaveToDir <> "" Then
+                gfrmMainForm.dlgFileOpen.InitialDirectory = SaveToDir
             Else
-                If SaveToDir <> "" Then
-                    gfrmMainForm.dlgFileOpen.InitialDirectory = SaveToDir
-                Else
-                    gfrmMainForm.dlgFileOpen.InitialDirectory = DataFromDirectory
-                End If
+                gfrmMainForm.dlgFileOpen.InitialDirectory = DataFromDirectory
             End If
         Else
             If SaveToDir <> "" Then

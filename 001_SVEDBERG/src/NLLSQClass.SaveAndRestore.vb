@@ -23,8 +23,7 @@ Partial Public Class NLLSQClass
             Err.Clear()
             ' As in RestoreFit, an error from Dir resumes past the test, so Err.Number and the
             ' test decide between the saved directory and the fallback.
-            Dim sFound As Boolean
-            sFound = Len(s) > 0 AndAlso Dir(s, vbDirectory) <> ""
+            Dim sFound As Boolean = Len(s) > 0 AndAlso Dir(s, vbDirectory) <> ""
             If Err.Number = 0 And sFound Then
                 dlg.InitialDirectory = s
             ElseIf SaveToDir <> "" Then
