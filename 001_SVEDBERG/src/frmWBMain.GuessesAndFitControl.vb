@@ -4,6 +4,18 @@ Partial Friend Class frmWBMain
     '-------------------------------------------------------------
 
 
+    ''' <summary>Removes guess row I: its label, guess box and check box.</summary>
+    Private Sub UnloadGuessRow(ByVal I As Integer)
+        Me.lblParameterName(I).Hide()
+        lblParameterName(I).Dispose()
+        Me.txtParmGuess(I).Hide()
+        RemoveHandler txtParmGuess(I).Leave, AddressOf Me.txtParmGuess_Leave
+        txtParmGuess(I).Dispose()
+        Me.chkFitParm(I).Hide()
+        RemoveHandler chkFitParm(I).CheckStateChanged, AddressOf Me.chkFitParm_CheckStateChanged
+        chkFitParm(I).Dispose()
+    End Sub
+
     '---------------------------------------------------------------------------------------
     'purpose: show the parameter guesses after file was read in
     'result: page1 parms
@@ -46,14 +58,7 @@ Partial Friend Class frmWBMain
             ' Extra rows are removed from the top down. Their handlers are detached before each
             ' control is disposed.
             For I = PrevShownParms - 1 To ShownParms Step -1
-                Me.lblParameterName(I).Hide()
-                lblParameterName(I).Dispose()
-                Me.txtParmGuess(I).Hide()
-                RemoveHandler txtParmGuess(I).Leave, AddressOf Me.txtParmGuess_Leave
-                txtParmGuess(I).Dispose()
-                Me.chkFitParm(I).Hide()
-                RemoveHandler chkFitParm(I).CheckStateChanged, AddressOf Me.chkFitParm_CheckStateChanged
-                chkFitParm(I).Dispose()
+                UnloadGuessRow(I)
             Next I
             ' Setting the count here makes the add-rows block below skip.
             PrevShownParms = ShownParms
@@ -132,9 +137,7 @@ Partial Friend Class frmWBMain
             Else ' in untested state
                 ' The rows already shown were placed for the old count, so every row is loaded again.
                 For I = 0 To PrevShownParms - 1
-                    RemoveHandler txtParmGuess(I).Leave, AddressOf Me.txtParmGuess_Leave
-                    RemoveHandler chkFitParm(I).CheckStateChanged, AddressOf Me.chkFitParm_CheckStateChanged
-                    lblParameterName(I).Dispose() : txtParmGuess(I).Dispose() : chkFitParm(I).Dispose()
+                    UnloadGuessRow(I)
                 Next
                 For I = 0 To Col1
                     LoadGuessRow(I, 0, 0)
