@@ -261,25 +261,45 @@ Public Class AxisScaleForm
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         ' The user has cancelled the changes so restore old min, max, interval values
         Select Case CallingAxis
-            ' Only max, min and major spacing are written back here, and only through the
-            ' Configure manual values. Zoom limits set by Apply, the minor spacing and tick
-            ' visibility keep whatever was last applied.
+            ' Only max, min and major spacing are written back here. The limits go back where Load
+            ' read them, the zoom limits when zoomed; the minor spacing and tick visibility keep
+            ' whatever was last applied.
             Case 0
-                CallingGraph.PeGrid.Configure.ManualMaxX = CDbl(OldMax)
-                CallingGraph.PeGrid.Configure.ManualMinX = CDbl(OldMin)
+                If CallingGraph.PeGrid.Zoom.Mode Then
+                    CallingGraph.PeGrid.Zoom.MaxX = If(CallingGraph.PeGrid.Configure.XAxisScaleControl = 2, Math.Log10(OldMax), CDbl(OldMax))
+                    CallingGraph.PeGrid.Zoom.MinX = If(CallingGraph.PeGrid.Configure.XAxisScaleControl = 2, Math.Log10(OldMin), CDbl(OldMin))
+                Else
+                    CallingGraph.PeGrid.Configure.ManualMaxX = CDbl(OldMax)
+                    CallingGraph.PeGrid.Configure.ManualMinX = CDbl(OldMin)
+                End If
                 CallingGraph.PeGrid.Configure.ManualXAxisLine = CDbl(OldMajor)
                 'we don't save interval
             Case 1
-                CallingGraph.PeGrid.Configure.ManualMaxTX = CDbl(OldMax)
-                CallingGraph.PeGrid.Configure.ManualMinTX = CDbl(OldMin)
+                If CallingGraph.PeGrid.Zoom.Mode Then
+                    CallingGraph.PeGrid.Zoom.MaxTX = If(CallingGraph.PeGrid.Configure.TXAxisScaleControl = 2, Math.Log10(OldMax), CDbl(OldMax))
+                    CallingGraph.PeGrid.Zoom.MinTX = If(CallingGraph.PeGrid.Configure.TXAxisScaleControl = 2, Math.Log10(OldMin), CDbl(OldMin))
+                Else
+                    CallingGraph.PeGrid.Configure.ManualMaxTX = CDbl(OldMax)
+                    CallingGraph.PeGrid.Configure.ManualMinTX = CDbl(OldMin)
+                End If
                 CallingGraph.PeGrid.Configure.ManualTXAxisLine = CDbl(OldMajor)
             Case 2
-                CallingGraph.PeGrid.Configure.ManualMaxY = CDbl(OldMax)
-                CallingGraph.PeGrid.Configure.ManualMinY = CDbl(OldMin)
+                If CallingGraph.PeGrid.Zoom.Mode Then
+                    CallingGraph.PeGrid.Zoom.MaxY = If(CallingGraph.PeGrid.Configure.YAxisScaleControl = 2, Math.Log10(OldMax), CDbl(OldMax))
+                    CallingGraph.PeGrid.Zoom.MinY = If(CallingGraph.PeGrid.Configure.YAxisScaleControl = 2, Math.Log10(OldMin), CDbl(OldMin))
+                Else
+                    CallingGraph.PeGrid.Configure.ManualMaxY = CDbl(OldMax)
+                    CallingGraph.PeGrid.Configure.ManualMinY = CDbl(OldMin)
+                End If
                 CallingGraph.PeGrid.Configure.ManualYAxisLine = CDbl(OldMajor)
             Case 3
-                CallingGraph.PeGrid.Configure.ManualMaxRY = CDbl(OldMax)
-                CallingGraph.PeGrid.Configure.ManualMinRY = CDbl(OldMin)
+                If CallingGraph.PeGrid.Zoom.Mode Then
+                    CallingGraph.PeGrid.Zoom.MaxRY = If(CallingGraph.PeGrid.Configure.RYAxisScaleControl = 2, Math.Log10(OldMax), CDbl(OldMax))
+                    CallingGraph.PeGrid.Zoom.MinRY = If(CallingGraph.PeGrid.Configure.RYAxisScaleControl = 2, Math.Log10(OldMin), CDbl(OldMin))
+                Else
+                    CallingGraph.PeGrid.Configure.ManualMaxRY = CDbl(OldMax)
+                    CallingGraph.PeGrid.Configure.ManualMinRY = CDbl(OldMin)
+                End If
                 CallingGraph.PeGrid.Configure.ManualRYAxisLine = CDbl(OldMajor)
         End Select
         CallingGraph.Refresh()
