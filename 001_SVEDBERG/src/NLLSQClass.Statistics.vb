@@ -535,20 +535,21 @@ bandsError:
 		
 		
 		For j = 0 To NSets - 1
-			For i = 1 To SetCounts(j) - 1
+			For i = 0 To SetCounts(j) - 1
 				
 				'Start with spt = 0.  Don't want to mix
 				'points from one set with another
 				If i = 0 Then
-					If Sign(Resid(i - 1, j)) <> -1 Then
+					R = R + 1
+					If Sign(Resid(i, j)) <> -1 Then
 						P = P + 1
 					Else
 						M = M + 1
 					End If
 				Else
-					' R counts sign changes between neighbours in the same set. The loop restarts
-					' for each j, so the last point of one set is never compared with the first
-					' point of the next.
+					' R counts runs: the first point of each set starts one, and each sign change
+					' between neighbours in the same set starts another. The last point of one set
+					' is never compared with the first point of the next.
 					If Sign(Resid(i, j)) <> -1 And Sign(Resid(i - 1, j)) <> -1 Then
 						P = P + 1
 						

@@ -73,6 +73,19 @@ Public Class PageSlipTests
         Assert.Equal(10, frm.Fit.ExpectedResidualFrequencies.Length)
     End Sub
 
+    ''' <summary>
+    ''' Residual signs + + + - and - - + + are two runs in each set: 4 runs of 5 positive and 3
+    ''' negative residuals, where 2 · 5 · 3 / 8 + 1 = 4.75 runs are expected.
+    ''' </summary>
+    <Fact>
+    Public Sub RunsTestCountsEveryRunOfEachSet()
+        Dim Fit As WBFit = NewAnalysis(0, False).Fit
+        Fit.NSets = 2 : Fit.SetCounts = {4S, 4S}
+        Fit.Resid = New Single(,) {{0.1!, -0.1!}, {0.1!, -0.1!}, {0.1!, 0.1!}, {-0.1!, 0.1!}}
+        Fit.CalcZ()
+        Assert.Equal(Math.Abs(4 - 4.75) / Math.Sqrt(2 * 5 * 3 * (2 * 5 * 3 - 8) / (8 ^ 2 * 7)), Fit.ZScore, 4)
+    End Sub
+
     <Fact>
     Public Sub ATypedMeniscusGuessIsUsed()
         Dim frm As frmWBMain = NewAnalysis(3)
