@@ -147,6 +147,7 @@ Module Print_support
                     ev.HasMorePages = False
                     Return
                 Else
+                    DrawGraphic1(ev, 0, ggraPesgo2)
                     gblnGraphic2Printed = True
                     ev.HasMorePages = False
                     Return
@@ -292,15 +293,17 @@ Module Print_support
     End Sub
 
     ''' <summary>
-    ''' Draws ggraPesgo1 into the printer's device context. ChartTop is measured in chart heights
-    ''' below the top margin, so 0 puts the chart at the margin and 1 directly below a first chart.
+    ''' Draws Chart, or ggraPesgo1 when none is given, into the printer's device context. ChartTop is
+    ''' measured in chart heights below the top margin, so 0 puts the chart at the margin and 1
+    ''' directly below a first chart.
     ''' </summary>
-    Friend Sub DrawGraphic1(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal ChartTop As Single)
+    Friend Sub DrawGraphic1(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal ChartTop As Single, Optional ByVal Chart As Gigasoft.ProEssentials.Pesgo = Nothing)
         Dim PageWidth, PageHeight As Integer
         Dim LeftMargin, RightMargin, TopMargin, BottomMargin As Integer
         Dim OK, ChartHeight As Integer
         Dim IntPointer As IntPtr
         Dim MeaSource As Integer
+        If Chart Is Nothing Then Chart = ggraPesgo1
 
         grx = e.Graphics
         ' Sizes in hundredths of an inch are converted to device pixels; for example 850 wide at
@@ -315,26 +318,26 @@ Module Print_support
         'Must restore the hDC when done drawing.
         ' You can not save it or re-use it at a later time.
         IntPointer = grx.GetHdc()
-        ggraPesgo1.PeFont.DpiX = e.PageSettings.PrinterResolution.X
-        ggraPesgo1.PeFont.DpiY = e.PageSettings.PrinterResolution.Y
+        Chart.PeFont.DpiX = e.PageSettings.PrinterResolution.X
+        Chart.PeFont.DpiY = e.PageSettings.PrinterResolution.Y
         OK = PageWidth - (LeftMargin + RightMargin)
         ' Each chart takes 48% of the printable height, so two stacked charts use 96% of it.
         ChartHeight = CInt(0.48 * (PageHeight - (TopMargin + BottomMargin)))
-        ggraPesgo1.PeFunction.ResetImageEx(OK, ChartHeight, LeftMargin, CInt(TopMargin + ChartTop * ChartHeight))
+        Chart.PeFunction.ResetImageEx(OK, ChartHeight, LeftMargin, CInt(TopMargin + ChartTop * ChartHeight))
 
-        MeaSource = Api.PEgetmeta(ggraPesgo1.PeSpecial.HObject)
+        MeaSource = Api.PEgetmeta(Chart.PeSpecial.HObject)
 
         ' For a bitmap and gradient background
         ' you must call PEbitmapandgradients() and fill the
         '  destination rectangle before PlayMetaFile():
 
-        If ggraPesgo1.PeColor.ViewingStyle = 0 And ggraPesgo1.PeColor.BitmapGradientMode Then
+        If Chart.PeColor.ViewingStyle = 0 And Chart.PeColor.BitmapGradientMode Then
             Dim DestRect As Gigasoft.ProEssentials.Structs.Rect = New Gigasoft.ProEssentials.Structs.Rect
             DestRect.Left = LeftMargin
             DestRect.Top = CInt(TopMargin + ChartTop * ChartHeight)
             DestRect.Right = LeftMargin + OK
             DestRect.Bottom = DestRect.Top + ChartHeight
-            Call Api.PEbitmapandgradients(ggraPesgo1.PeSpecial.HObject, IntPointer.ToInt32, IntPointer.ToInt32, DestRect)
+            Call Api.PEbitmapandgradients(Chart.PeSpecial.HObject, IntPointer.ToInt32, IntPointer.ToInt32, DestRect)
 
         End If
 
