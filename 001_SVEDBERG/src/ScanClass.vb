@@ -569,6 +569,7 @@ laschance:
         Exit Sub
 ErrorHandler:
         MsgBox("Error " & ErrorToString() & " during despiking routine", 48, TheProgram)
+        count = 0
         For i = 0 To MaxScans - 1
             If (ScansIncluded(i) And Len(Trim(ScanList(i))) > 0) Then
                 DespikedPoints(count) = SetPoints(i)
