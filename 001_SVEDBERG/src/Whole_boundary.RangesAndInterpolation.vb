@@ -372,8 +372,8 @@ Partial Module Whole_boundary
                 low = gfitCurrentFit.FitRMin
                 high = gfitCurrentFit.FitRMax
             Else
-                low = gscnCurrentScans.DespikedX(gscnCurrentScans.SetEndsLeft(gscnCurrentScans.SetMap(Index)), gscnCurrentScans.SetMap(Index))
-                high = gscnCurrentScans.DespikedX(gscnCurrentScans.SetEndsRight(gscnCurrentScans.SetMap(Index)), gscnCurrentScans.SetMap(Index))
+                low = gscnCurrentScans.DespikedX(gscnCurrentScans.SetEndsLeft(gscnCurrentScans.SetMap(Index)), Index)
+                high = gscnCurrentScans.DespikedX(gscnCurrentScans.SetEndsRight(gscnCurrentScans.SetMap(Index)), Index)
             End If
             Pesgo1.PeAnnotation.Line.XAxis(0) = high
             Pesgo1.PeAnnotation.Line.XAxisColor(0) = ColorTranslator.FromOle(QBColor(10))
