@@ -474,7 +474,7 @@ Err_SingleGraph:
                 Next j
             End If
 
-            gscnCurrentScans.SetDataRight(rlimit, gscnCurrentScans.SetMap(i), WasCanceled)
+            gscnCurrentScans.SetDataRight(rlimit, CShort(i), WasCanceled)
             If WasCanceled Then
                 System.Array.Copy(oldlim, gscnCurrentScans.SetEndsRight, gscnCurrentScans.MaxScans)
                 Exit Sub
@@ -496,7 +496,7 @@ Err_SingleGraph:
             ' meniscus 5.9 and width 0.02 give at least 5.92.
             rlimit = gscnCurrentScans.Meniscus * Math.Exp(1.0E-13 * SMin * gscnCurrentScans.ForceIntegral(gscnCurrentScans.SetMap(i)))
             If rlimit < gscnCurrentScans.Meniscus + gscnCurrentScans.MeniscusWidth Then rlimit = gscnCurrentScans.Meniscus + gscnCurrentScans.MeniscusWidth
-            gscnCurrentScans.SetDataLeft(rlimit, gscnCurrentScans.SetMap(i), WasCanceled)
+            gscnCurrentScans.SetDataLeft(rlimit, CShort(i), WasCanceled)
             If WasCanceled Then
                 System.Array.Copy(oldlim, gscnCurrentScans.SetEndsLeft, gscnCurrentScans.MaxScans)
                 Exit Sub

@@ -40,6 +40,27 @@ Public Class PageSlipTests
         End With
     End Sub
 
+    ''' <summary>With the 2nd scan unticked, Limit S(min) starts each scan's range at its own radius for that s.</summary>
+    <Fact>
+    Public Sub LimitingSMinWithAScanUntickedStartsEachScanAtThatS()
+        Dim frm As frmWBMain = NewAnalysis(1)
+        frm.cmdBack.PerformClick()
+        frm.lstFileList.SetItemChecked(1, False)
+        frm.cmdNext.PerformClick()
+        Dim Answer = AnsweringYes()
+        frm.cmdNext.PerformClick()
+        frm.txtSMin.Text = "3"
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.chkLimitSMin, {EventArgs.Empty})
+        Answer.Dispose()
+        With gscnCurrentScans
+            For i As Integer = 0 To .UsedScans - 1
+                Dim Left As Integer = .SetEndsLeft(.SetMap(i))
+                Dim S = Function(k As Integer) Math.Log(.DespikedX(k, i) / .Meniscus) * 1.0E+13 / .ForceIntegral(.SetMap(i))
+                Assert.True(S(Left) >= 3 AndAlso S(Left - 1) < 3)
+            Next
+        End With
+    End Sub
+
     ''' <summary>
     ''' Normal residuals (3000, in 3 sets): the bin-count search and a chosen count of bins each
     ''' give an even count whose expected counts follow the normal curve in every bin.
