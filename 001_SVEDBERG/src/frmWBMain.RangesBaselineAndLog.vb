@@ -235,6 +235,7 @@ Partial Friend Class frmWBMain
                         AddtoLog("A baseline scan was loaded from file " & fname & ".")
                         chkUseBaseline.Enabled = True
                         chkUseBaseline.Checked = True
+                        Fit.InvalidateFitData()
                     Else
                         txtBaseline.Text = ""
                     End If
@@ -250,6 +251,7 @@ Partial Friend Class frmWBMain
                     ReDim Fit.Data.BaseX(0)
                     ReDim Fit.Data.BaseY(0)
                     Fit.Data.BasePoints = 0
+                    Fit.InvalidateFitData()
                 End If
                 Fit.Data.BaseName = ""
                 Fit.Data.BasePath = ""

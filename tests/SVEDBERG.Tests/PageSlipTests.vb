@@ -1,3 +1,4 @@
+Imports System.IO
 Imports SVEDBERG
 
 ''' <summary>Slips in the pages' own code that gave wrong results, each tried as a user would.</summary>
@@ -59,6 +60,41 @@ Public Class PageSlipTests
                 Assert.True(S(Left) >= 3 AndAlso S(Left - 1) < 3)
             Next
         End With
+    End Sub
+
+    ''' <summary>
+    ''' From the model page, goes back to the load page, picks FileName in the baseline dialog (Nothing
+    ''' cancels it, which removes the baseline) and returns; gives a point of the fit data then built.
+    ''' </summary>
+    Private Function FitDataWithBaseline(ByVal frm As frmWBMain, ByVal FileName As String) As Single
+        frm.cmdBack.PerformClick() : frm.cmdBack.PerformClick()
+        frm.grpBaseline.Enabled = True      ' as the load button leaves it
+        Dim Pick As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Pick.Tick, Sub()
+                                  For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal AndAlso m.GetType().Assembly Is GetType(Form).Assembly).ToArray()
+                                      Dim NameBox = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                      If NameBox Is Nothing Then f.DialogResult = DialogResult.Yes : Continue For
+                                      If FileName IsNot Nothing Then NameBox.Text = FileName
+                                      f.Controls.OfType(Of Button).First(Function(b) b.Text = If(FileName Is Nothing, "Cancel", "Open")).PerformClick()
+                                  Next
+                              End Sub
+        Pick.Start()
+        frm.cmdBaselineSelect.PerformClick()
+        frm.cmdNext.PerformClick() : frm.cmdNext.PerformClick()
+        Pick.Dispose()
+        Return gfitCurrentFit.Y(5, 0)
+    End Function
+
+    <Fact>
+    Public Sub AChangedOrRemovedBaselineIsUsedInTheNextFitData()
+        Dim frm As frmWBMain = NewAnalysis(2)
+        Dim Plain As Single = gfitCurrentFit.Y(5, 0)
+        Dim WithFirst As Single = FitDataWithBaseline(frm, Path.Combine(DataDir(), "scan1.RA1"))
+        Dim WithSecond As Single = FitDataWithBaseline(frm, Path.Combine(DataDir(), "scan3.RA1"))
+        Dim Removed As Single = FitDataWithBaseline(frm, Nothing)
+        Assert.NotEqual(Plain, WithFirst)
+        Assert.NotEqual(WithFirst, WithSecond)
+        Assert.Equal(Plain, Removed)
     End Sub
 
     ''' <summary>
