@@ -212,7 +212,7 @@ Partial Friend Class frmWBMain
             If dlgChoice = Windows.Forms.DialogResult.OK Then
                 fname = dlgFileOpen.FileName
                 'Get file type
-                If UCase(Mid(fname, InStr(fname, ".") + 1, 2)) = "RI" Then
+                If UCase(Mid(fname, InStrRev(fname, ".") + 1, 2)) = "RI" Then
                     Dim IntensityForm As New frmIntensity
                     IntensityForm.ShowDialog()
                     IntensityForm.Dispose()

@@ -97,6 +97,19 @@ Public Class PageSlipTests
         Assert.Equal(Plain, Removed)
     End Sub
 
+    ''' <summary>An intensity baseline (.RI1) in a folder whose name holds a dot is read by channel.</summary>
+    <Fact>
+    Public Sub AnIntensityBaselineInAFolderWithADotAsksForItsChannel()
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "svedberg.test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Folder)
+        File.Copy(Path.Combine(DataDir(), "scan1.RA1"), Path.Combine(Folder, "base.RI1"))
+        Dim Asked As Boolean
+        WhenShown(Of frmIntensity)(Sub(d) Asked = True)
+        FitDataWithBaseline(NewAnalysis(2), Path.Combine(Folder, "base.RI1"))
+        Directory.Delete(Folder, True)
+        Assert.True(Asked)
+    End Sub
+
     ''' <summary>
     ''' Normal residuals (3000, in 3 sets): the bin-count search and a chosen count of bins each
     ''' give an even count whose expected counts follow the normal curve in every bin.
