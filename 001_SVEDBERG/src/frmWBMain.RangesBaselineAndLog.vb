@@ -123,7 +123,8 @@ Partial Friend Class frmWBMain
                 AddtoLog("Fitting function changed to Behlke function with buildup at cell base.")
             End If
             ' With no limit set yet, one is estimated here. If no data is loaded, a data set is
-            ' first built over a uniform range, and fit data is invalidated only in that path.
+            ' first built over a uniform range for the estimate. The fit data is invalidated either
+            ' way, so the next data set is built within the limit.
             If Not Fit.Data.BuildupSet Then
                 If Not Fit.DataLoaded Then
                     SetRangeUniformly()
@@ -134,6 +135,7 @@ Partial Friend Class frmWBMain
                     SetBuilduplimit()
                 End If
             End If
+            Fit.InvalidateFitData()
             txtMaxBuildup.Enabled = True
             graSetMeniscus.PeAnnotation.Line.YAxis(0) = gfitCurrentFit.Data.BuildupLimit
             graSetMeniscus.PeAnnotation.Line.YAxisColor(0) = Color.Yellow

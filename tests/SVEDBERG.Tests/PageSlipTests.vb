@@ -41,6 +41,21 @@ Public Class PageSlipTests
         End With
     End Sub
 
+    ''' <summary>Back on the meniscus page, ticking Limit cuts the fit data already built at the new limit.</summary>
+    <Fact>
+    Public Sub ALimitTickedOnBuiltDataCutsTheBuildup()
+        Dim frm As frmWBMain = NewAnalysis(2)
+        Dim Counts As Short() = CType(gfitCurrentFit.SetCounts.Clone(), Short())
+        frm.cmdBack.PerformClick()
+        Dim Answer = AnsweringYes()
+        gfitCurrentFit.Data.BuildupFactor = 0.5!      ' as set in Preferences, so the plateau exceeds the limit
+        frm.chkLimitBuildup.Checked = True
+        frm.cmdNext.PerformClick()
+        Answer.Dispose()
+        Assert.True(gfitCurrentFit.Data.BuildupExceeded)
+        Assert.True(gfitCurrentFit.SetCounts(2) < Counts(2))
+    End Sub
+
     ''' <summary>With the 2nd scan unticked, Limit S(min) starts each scan's range at its own radius for that s.</summary>
     <Fact>
     Public Sub LimitingSMinWithAScanUntickedStartsEachScanAtThatS()
