@@ -108,6 +108,8 @@ Public Class ScanClass
 				Comment(k - 1) = Comment(k)
 				NumAverages(k - 1) = NumAverages(k)
 				Offset(k - 1) = Offset(k)
+				SetEndsLeft(k - 1) = SetEndsLeft(k)
+				SetEndsRight(k - 1) = SetEndsRight(k)
 				ScanList(k - 1) = ScanList(k)
 				ScanDirectories(k - 1) = ScanDirectories(k)
 				ScansIncluded(k - 1) = ScansIncluded(k)

@@ -9,6 +9,7 @@ Public Class PageSlipTests
         Dim frm As frmWBMain = NewAnalysis()
         With gfitCurrentFit.Data.Scans
             .Temperature(1) = 20.5! : .Temperature(2) = 20.6!      ' as scans whose temperature lines differ
+            .SetEndsRight(2) = 123S      ' as a limit by s leaves it
             Dim LastName As String = .ScanList(2), LastTime As Single = .ElapsedTime(2), LastY As Single = .RawY(50, 2)
             frm.cmdRemoveScans.Enabled = True      ' as the load button leaves it
             frm.lstFileList.SetSelected(1, True)
@@ -18,6 +19,7 @@ Public Class PageSlipTests
             Assert.Equal(LastTime, .ElapsedTime(1))
             Assert.Equal(LastY, .RawY(50, 1))
             Assert.Equal(20.6!, .Temperature(1))
+            Assert.Equal(123S, .SetEndsRight(1))
         End With
     End Sub
 
