@@ -86,16 +86,7 @@ Public Class PageSlipTests
     Private Function FitDataWithBaseline(ByVal frm As frmWBMain, ByVal FileName As String) As Single
         frm.cmdBack.PerformClick() : frm.cmdBack.PerformClick()
         frm.grpBaseline.Enabled = True      ' as the load button leaves it
-        Dim Pick As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Pick.Tick, Sub()
-                                  For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal AndAlso m.GetType().Assembly Is GetType(Form).Assembly).ToArray()
-                                      Dim NameBox = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                                      If NameBox Is Nothing Then f.DialogResult = DialogResult.Yes : Continue For
-                                      If FileName IsNot Nothing Then NameBox.Text = FileName
-                                      f.Controls.OfType(Of Button).First(Function(b) b.Text = If(FileName Is Nothing, "Cancel", "Open")).PerformClick()
-                                  Next
-                              End Sub
-        Pick.Start()
+        Dim Pick = AnsweringFileDialog(FileName, If(FileName Is Nothing, "Cancel", "Open"))
         frm.cmdBaselineSelect.PerformClick()
         frm.cmdNext.PerformClick() : frm.cmdNext.PerformClick()
         Pick.Dispose()

@@ -101,17 +101,7 @@ Public Class SaveRestoreTests
     <Fact>
     Public Sub SaveAsWritesTheAnalysisToTheFileNamedInTheSaveDialog()
         Dim FileName As String = Path.Combine(Path.GetTempPath(), "svedberg-test-" & Guid.NewGuid().ToString("N") & ".sved")
-        ' Types the name into the save dialog and presses its Save button; other questions get Yes.
-        Dim Answer As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler Answer.Tick, Sub()
-                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(g) g.Modal).ToArray()
-                                        Dim NameBox = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                                        If NameBox Is Nothing Then f.DialogResult = DialogResult.Yes : Continue For
-                                        NameBox.Text = FileName
-                                        f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
-                                    Next
-                                End Sub
-        Answer.Start()
+        Dim Answer = AnsweringFileDialog(FileName, "Save")
         Dim Fit As WBFit = NewAnalysis(3).Fit
         Fit.SaveFit("sved")
         Answer.Stop()

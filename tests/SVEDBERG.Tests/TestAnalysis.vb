@@ -43,6 +43,24 @@ Friend Module TestAnalysis
         Return Yes
     End Function
 
+    ''' <summary>
+    ''' Types FileName (unless Nothing) into the file dialog's name box and presses its Button; the
+    ''' program's message boxes get Yes, until stopped.
+    ''' </summary>
+    Friend Function AnsweringFileDialog(ByVal FileName As String, ByVal Button As String) As System.Windows.Forms.Timer
+        Dim Answer As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler Answer.Tick, Sub()
+                                    For Each f As Form In Application.OpenForms.Cast(Of Form).Where(Function(m) m.Modal AndAlso m.GetType().Assembly Is GetType(Form).Assembly).ToArray()
+                                        Dim NameBox = f.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                                        If NameBox Is Nothing Then f.DialogResult = DialogResult.Yes : Continue For
+                                        If FileName IsNot Nothing Then NameBox.Text = FileName
+                                        f.Controls.OfType(Of Button).First(Function(b) b.Text = Button).PerformClick()
+                                    Next
+                                End Sub
+        Answer.Start()
+        Return Answer
+    End Function
+
     ''' <summary>A new analysis window, with the test scans loaded when Scans is set, taken Steps pages on.</summary>
     Friend Function NewAnalysis(Optional ByVal Steps As Integer = 0, Optional ByVal Scans As Boolean = True) As frmWBMain
         TheProgram = "SVEDBERG"
